@@ -1,0 +1,94 @@
+Imports System.Web
+Imports System.Web.UI
+
+Public Class tea_liuyan
+    Inherits System.Web.UI.Page
+    Implements System.Web.SessionState.IRequiresSessionState
+
+    Protected WithEvents T_liu As Global.System.Web.UI.WebControls.TextBox
+    Protected WithEvents btn_liu As Global.System.Web.UI.WebControls.Button
+    Protected WithEvents message As Global.System.Web.UI.WebControls.Label
+    Protected WithEvents L_neirong As Global.System.Web.UI.WebControls.Label
+    Protected WithEvents form1 As Global.System.Web.UI.HtmlControls.HtmlForm
+
+    Protected Sub btn_liu_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btn_liu.Click
+        Dim mylink As New MIRIRIA_FUNCTION
+        Dim neirong As String
+        Dim tea As String = Request.QueryString.Item("tea")
+        Dim name As String = System.Web.HttpUtility.UrlDecode(Request.Cookies("mycount").Item("xingming"))
+        neirong = T_liu.Text.Trim
+        If (neirong.Trim.Length < 5) Then
+            message.Text = "<font color=red>请填写内容，或内容太短！</font>"
+        Else
+            message.Text = mylink.LiuYan_add(tea, name, neirong)
+        End If
+        bind()
+        mylink = Nothing
+    End Sub
+    Sub bind()
+        Dim mylink As New MIRIRIA_FUNCTION
+        Dim tea As String = Request.QueryString.Item("tea")
+        Dim name As String = System.Web.HttpUtility.UrlDecode(Request.Cookies("mycount").Item("xingming"))
+        L_neirong.Text = mylink.LiuYan_bind(tea, name)
+        mylink = Nothing
+    End Sub
+    Sub del()
+        Dim ids As Integer
+        Dim mylink As New MIRIRIA_FUNCTION
+        Dim tea As String = Request.QueryString.Item("tea")
+        ids = Request.QueryString.Item("id")
+        message.Text = mylink.LiuYan_del(tea, ids)
+        mylink = Nothing
+    End Sub
+
+    Sub ifdenglu()
+        Dim mychk As New MIRIRIA_FUNCTION
+        If mychk.IfLogined Then
+        Else
+            Response.Redirect("login.aspx")
+        End If
+        mychk = Nothing
+    End Sub
+
+    Public Sub MyCss()
+        If IsNothing(Request.Cookies("mystyle")) Then
+            Response.Redirect("login.aspx")
+        End If
+        Dim Css_js As String = System.Web.HttpUtility.UrlDecode(Request.Cookies("mystyle").Item("Css_js"))
+        Dim Css_width As String = System.Web.HttpUtility.UrlDecode(Request.Cookies("mystyle").Item("Css_width"))
+        Dim css_my As String = System.Web.HttpUtility.UrlDecode(Request.Cookies("mystyle").Item("Css_my"))
+
+        '加载皮肤 库文件
+        Dim mHL As New HtmlControls.HtmlLink()
+        mHL.Attributes.Add("type", "text/css")
+        mHL.Attributes.Add("rel", "stylesheet")
+        mHL.Attributes.Add("href", "css/jq/" & Css_js & "/custom.css")
+        Header.Controls.Add(mHL)
+
+        Dim mHL2 As New HtmlControls.HtmlLink()
+        mHL2.Attributes.Add("type", "text/css")
+        mHL2.Attributes.Add("rel", "stylesheet")
+        mHL2.Attributes.Add("href", "css/my/" & Css_width & ".css")
+        Header.Controls.Add(mHL2)
+
+        Dim mHL3 As New HtmlControls.HtmlLink()
+        mHL3.Attributes.Add("type", "text/css")
+        mHL3.Attributes.Add("rel", "stylesheet")
+        mHL3.Attributes.Add("href", "css/muban/" & css_my & "/css.css")
+        Header.Controls.Add(mHL3)
+    End Sub
+
+    Protected Sub Page_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
+        MyCss()
+        If Page.IsPostBack Then
+        Else
+            ifdenglu()
+        End If
+        If (Request.QueryString.Item("id") <> "") Then
+            del()
+            bind()
+        Else
+            bind()
+        End If
+    End Sub
+End Class

@@ -1,0 +1,4 @@
+Partial Public Class show_top_res
+    Inherits System.Web.UI.Page
+
+End Class
