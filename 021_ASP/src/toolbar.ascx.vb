@@ -4,7 +4,7 @@ Imports System.Web.UI.Page
 Imports System.Web.HttpApplication
 
 
-Partial Class admin_toolbar
+Partial Public Class admin_toolbar
     Inherits System.Web.UI.UserControl
 
     Protected ReadOnly Property Profile() As System.Web.Profile.DefaultProfile

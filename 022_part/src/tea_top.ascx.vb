@@ -1,6 +1,6 @@
 Imports System.Web
 Imports Drameto
-Partial Class tea_top
+Partial Public Class tea_top
     Inherits System.Web.UI.UserControl
     Public NowWeek As String
     Public ZuoYouMing As String

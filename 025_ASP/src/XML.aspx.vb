@@ -1,6 +1,6 @@
 Imports System.Xml
 
-Public Class XML
+Public Class XML_page
     Inherits System.Web.UI.Page
     Implements System.Web.SessionState.IRequiresSessionState
 

@@ -68,7 +68,7 @@ Public Class my_mypic
 
         thumnailpath = Server.MapPath(thumnailpath)
 
-        Dim image As Image = System.Drawing.Bitmap.FromFile(originalimagepath)
+        Dim image As System.Drawing.Image = System.Drawing.Bitmap.FromFile(originalimagepath)
         Dim newWidth As Integer = width
 
         Dim newHeight As Integer = height

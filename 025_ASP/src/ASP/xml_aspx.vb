@@ -6,7 +6,7 @@ Namespace ASP
 
     <System.Runtime.CompilerServices.CompilerGlobalScope()>
     Public Class xml_aspx
-        Inherits XML
+        Inherits XML_page
 
         Private Shared __initialized As Boolean
         Private Shared __fileDependencies As Object

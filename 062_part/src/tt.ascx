@@ -1,0 +1,1 @@
+<%@ Control Language="VB" AutoEventWireup="false" Inherits="ASP.admin_tt_ascx" %>

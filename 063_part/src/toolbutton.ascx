@@ -1,0 +1,1 @@
+<%@ Control Language="VB" AutoEventWireup="false" Inherits="ASP.my_toolbutton_ascx" %>
