@@ -1,4 +1,4 @@
-<%@ Page Language="vb" AutoEventWireup="false" CodeFile="ziyuan.aspx.vb" Inherits="admin_ziyuan" %>
+<%@ Page Language="vb" AutoEventWireup="false" CodeBehind="ziyuan.aspx.vb" Inherits="admin_ziyuan" %>
 <%@ Register TagPrefix="uc1" TagName="toolbar" Src="toolbar.ascx" %>
 <!DOCTYPE html PUBLIC "-//W3C//DTD XHTML 1.0 Transitional//EN" "http://www.w3.org/TR/xhtml1/DTD/xhtml1-transitional.dtd">
 

@@ -1,6 +1,6 @@
 Imports System.Web.UI.WebControls
 
-Partial Class admin_ziyuan
+Partial Public Class admin_ziyuan
     Inherits System.Web.UI.Page
     ''' <summary>
     ''' The number is converted from text to Integer implicitly, so non-numeric input throws. A
@@ -81,7 +81,7 @@ Partial Class admin_ziyuan
 
     End Sub
     Protected Sub Page_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
-        Call BindData()
+        If Not IsPostBack Then Call BindData()
     End Sub
 
     Protected Sub Btn_hide_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Btn_hide.Click

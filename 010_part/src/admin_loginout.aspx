@@ -1,4 +1,4 @@
-<%@ Page Language="VB" AutoEventWireup="false" CodeFile="admin_loginout.aspx.vb" Inherits="admin_admin_loginout" EnableSessionState="True" %>
+<%@ Page Language="VB" AutoEventWireup="false" CodeBehind="admin_loginout.aspx.vb" Inherits="admin_admin_loginout" EnableSessionState="True" %>
 <%@ Register Src="toolbar.ascx" TagName="toolbar" TagPrefix="uc1" %>
 <!DOCTYPE html PUBLIC "-//W3C//DTD XHTML 1.0 Transitional//EN" "http://www.w3.org/TR/xhtml1/DTD/xhtml1-transitional.dtd">
 

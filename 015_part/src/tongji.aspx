@@ -1,4 +1,4 @@
-<%@ Page Language="VB" AutoEventWireup="false" CodeFile="tongji.aspx.vb" Inherits="my_tongji" %>
+<%@ Page Language="VB" AutoEventWireup="false" CodeBehind="tongji.aspx.vb" Inherits="my_tongji" %>
 
 <%@ Register Src="toolbutton.ascx" TagName="toolbutton" TagPrefix="uc1" %>
 

@@ -1,4 +1,4 @@
-<%@ Page Language="VB" AutoEventWireup="false" CodeFile="xueqi_2.aspx.vb" Inherits="admin_xueqi_2" %>
+<%@ Page Language="VB" AutoEventWireup="false" CodeBehind="xueqi_2.aspx.vb" Inherits="admin_xueqi_2" %>
 <%@ Register Src="toolbar.ascx" TagName="toolbar" TagPrefix="uc1" %>
 <%@ Register Src="tt.ascx" TagName="tt" TagPrefix="uc2" %>
 

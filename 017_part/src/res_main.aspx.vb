@@ -2,7 +2,7 @@ Imports Setting
 Imports System.Web.UI.HtmlControls
 Imports System.Web.UI.WebControls
 
-Partial Class res_main
+Partial Public Class res_main
     Inherits System.Web.UI.Page
     Public NeiRong As String
     Public Num_youxiajiao As Integer = CInt(System.Configuration.ConfigurationManager.AppSettings("ShouYeXianShi_youxiajiao_shuliang_gundongshuliang"))

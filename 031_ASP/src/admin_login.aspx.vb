@@ -19,7 +19,7 @@ Public Class admin_admin_login
             Response.Cookies("admin").Expires = Now.AddDays(1)
             Response.Cookies("admin")("logined") = "true"
             L_wrong.Text = "登陆成功！"
-            Response.Redirect("index.aspx")
+            Response.Redirect("init.aspx")
         Else
             L_wrong.Text = "错误：检查用户名和密码是否正确!"
         End If

@@ -1,4 +1,4 @@
-<%@ Page Language="VB" AutoEventWireup="false" CodeFile="style.aspx.vb" Inherits="my_style" %>
+<%@ Page Language="VB" AutoEventWireup="false" CodeBehind="style.aspx.vb" Inherits="my_style" %>
 <%@ Register Src="toolbutton.ascx" TagName="toolbutton" TagPrefix="uc1" %>
 
 <!DOCTYPE html PUBLIC "-//W3C//DTD XHTML 1.0 Transitional//EN" "http://www.w3.org/TR/xhtml1/DTD/xhtml1-transitional.dtd">

@@ -1,6 +1,6 @@
 Imports MIRIRIA_FUNCTION
 
-Partial Class my_style
+Partial Public Class my_style
     Inherits System.Web.UI.Page
     Implements System.Web.SessionState.IRequiresSessionState
 

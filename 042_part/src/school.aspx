@@ -1,6 +1,4 @@
-<%@ Page Language="VB" AutoEventWireup="false" CodeFile="school.aspx.vb" Inherits="admin_school"  Debug="true" EnableSessionState ="True"  %>
-<%@ Register Assembly="BDDNumberTextBox" Namespace="BDD.Web.UI" TagPrefix="BDD" %>
-<%@ Register assembly="BDDNumberTextBox" namespace="BDD.Web.UI" tagprefix="BDD" %>
+<%@ Page Language="VB" AutoEventWireup="false" CodeBehind="school.aspx.vb" Inherits="admin_school"  Debug="true" EnableSessionState ="True"  %>
 <%@ Register Src="toolbar.ascx" TagName="toolbar" TagPrefix="uc1" %>
 
 

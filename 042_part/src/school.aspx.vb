@@ -1,6 +1,6 @@
 Imports System.Xml
 
-Partial Class admin_school
+Partial Public Class admin_school
     Inherits System.Web.UI.Page
 
     Protected ReadOnly Property Profile() As System.Web.Profile.DefaultProfile

@@ -1,4 +1,4 @@
-<%@ Page Language="VB" AutoEventWireup="false" CodeFile="pinglun_add_del.aspx.vb" Inherits="pinglun_add" %>
+<%@ Page Language="VB" AutoEventWireup="false" CodeBehind="pinglun_add_del.aspx.vb" Inherits="pinglun_add" %>
 
 <!DOCTYPE html PUBLIC "-//W3C//DTD XHTML 1.0 Transitional//EN" "http://www.w3.org/TR/xhtml1/DTD/xhtml1-transitional.dtd">
 

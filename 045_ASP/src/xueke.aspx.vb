@@ -78,12 +78,11 @@ Public Class admin_xueke
     End Sub
 
     ''' <summary>
-    ''' This binds on every request, postbacks included, and runs before the click and grid
-    ''' handlers, which bind again after their changes.
+    ''' This binds on the first request only; the click and grid handlers bind again after their changes.
     ''' </summary>
     Protected Sub Page_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         '在此处放置用户代码以初始化页面
-        BindData()
+        If Not IsPostBack Then BindData()
     End Sub
 
     Protected Sub Btn_hide_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Btn_hide.Click

@@ -1,4 +1,4 @@
-<%@ Page Language="VB" AutoEventWireup="false" EnableSessionState="True" CodeFile="login.aspx.vb" Inherits="login" validateRequest="true" %>
+<%@ Page Language="VB" AutoEventWireup="false" EnableSessionState="True" CodeBehind="login.aspx.vb" Inherits="login" validateRequest="true" %>
 <!DOCTYPE html PUBLIC "-//W3C//DTD XHTML 1.0 Transitional//EN" "http://www.w3.org/TR/xhtml1/DTD/xhtml1-transitional.dtd">
 <html xmlns="http://www.w3.org/1999/xhtml">
 <head runat="server">

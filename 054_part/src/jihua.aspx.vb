@@ -3,7 +3,7 @@ Imports System.IO
 Imports Microsoft.VisualBasic
 Imports Brettle.Web.NeatUpload
 
-Partial Class my_jihua
+Partial Public Class my_jihua
     Inherits System.Web.UI.Page
 
     Protected Sub btn_add_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btn_add.Click

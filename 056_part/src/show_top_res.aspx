@@ -1,4 +1,4 @@
-<%@ Page Language="VB" AutoEventWireup="false" CodeFile="show_top_res.aspx.vb" Inherits="show_top_res" %>
+<%@ Page Language="VB" AutoEventWireup="false" CodeBehind="show_top_res.aspx.vb" Inherits="show_top_res" %>
 
 <!DOCTYPE html PUBLIC "-//W3C//DTD XHTML 1.0 Transitional//EN" "http://www.w3.org/TR/xhtml1/DTD/xhtml1-transitional.dtd">
 

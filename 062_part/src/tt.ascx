@@ -1,1 +1,1 @@
-<%@ Control Language="VB" AutoEventWireup="false" Inherits="ASP.admin_tt_ascx" %>
+<%@ Control Language="VB" AutoEventWireup="false" Inherits="ASP.admin_tt_ascx" ClassName="admin_tt_view" %>

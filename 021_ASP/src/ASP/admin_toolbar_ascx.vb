@@ -12,7 +12,7 @@ Namespace ASP
             MyBase.New()
             Me.AppRelativeVirtualPath = "~/admin/toolbar.ascx"
             If Not admin_toolbar_ascx.__initialized Then
-                admin_toolbar_ascx.__stringResource = Me.ReadStringResource()
+                admin_toolbar_ascx.__stringResource = System.Web.UI.TemplateControl.ReadStringResource(GetType(admin_toolbar_ascx))
                 admin_toolbar_ascx.__initialized = True
             End If
         End Sub

@@ -58,7 +58,7 @@ Namespace ASP
             ' Only a setting whose number equals 1, such as "1" or "1.0", shows the scrolling
             ' list.
             If CDbl(ConfigurationManager.AppSettings("ShouYeGongDong")) = 1 Then
-                __w.Write(vbCrLf & vbTab & "<div class=""index_top_zhong"" >" & vbCrLf & vbTab & "<marquee direction=""left"" scrollamount=""3""  onMouseOver=""this.stop()"" onMouseOut=""this.start()"">" & vbCrLf & vbTab & "<a href=""paihangbang.aspx"" target=""_blank"">")
+                __w.Write(vbCrLf & vbTab & "<div class=""index_top_zhong"" >" & vbCrLf & vbTab & "<marquee direction=""left"" scrollamount=""3""  onMouseOver=""this.stop()"" onMouseOut=""this.start()"">" & vbCrLf & vbTab & "<a href=""ph.aspx"" target=""_blank"">")
                 ' Controls(0) is the label added in __BuildControlTree, its only child, so with
                 ' the setting off its text is never shown.
                 parameterContainer.Controls(0).RenderControl(__w)

@@ -1,0 +1,39 @@
+#!/usr/bin/env bash
+# Builds App.dll and the C# error page, and assembles the runnable site in site/ (or SITE_DIR).
+set -euo pipefail
+cd "$(dirname "$0")"
+S=${SITE_DIR:-site}
+dotnet build App.vbproj -nologo -v q -c Release
+dotnet build 002_NeatUpload/src/Error413.csproj -nologo -v q -c Release
+mkdir -p $S/bin
+cp bin/Release/net48/App.dll bin/Release/net48/ExcelDataReader.dll 002_NeatUpload/src/bin/Release/net48/NeatUpload.Error413.dll $S/bin/
+dotnet msbuild App.vbproj -nologo -getProperty:PkgMicrosoft_CodeDom_Providers_DotNetCompilerPlatform > $S/bin/roslyn.path
+# Markup pages and user controls, each to its URL path.
+while read -r src url; do
+  mkdir -p "$S/$(dirname "$url")"
+  cp "$src" "$S/$url"
+done <<'LIST'
+006_part/src/ziyuan.aspx admin/ziyuan.aspx
+010_part/src/admin_loginout.aspx admin/admin_loginout.aspx
+015_part/src/tongji.aspx my/tongji.aspx
+016_part/src/xueqi_2.aspx admin/xueqi_2.aspx
+017_part/src/res_main.aspx res_main.aspx
+021_ASP/src/toolbar.ascx admin/toolbar.ascx
+037_part/src/style.aspx my/style.aspx
+042_part/src/school.aspx admin/school.aspx
+044_part/src/pinglun_add_del.aspx pinglun_add_del.aspx
+049_part/src/login.aspx login.aspx
+054_part/src/jihua.aspx my/jihua.aspx
+056_part/src/show_top_res.aspx show_top_res.aspx
+062_part/src/tt.ascx admin/tt.ascx
+063_part/src/toolbutton.ascx my/toolbutton.ascx
+064_part/src/show_tongzhi_all.aspx show_tongzhi_all.aspx
+065_part/src/show_jihua.aspx show_jihua.aspx
+066_part/src/nianji.aspx admin/nianji.aspx
+LIST
+[ -f $S/web.config ] || cp web.config $S/web.config
+# The folders the site writes to, and any missing database made from its schema.
+mkdir -p "$S"/{app_data,upload/{teacher,muban,tongzhi,jihua},uploadfile,photo_temp,photo_small,photo,images/index,css/login}
+for db in main subject print tea; do
+  [ -f "$S/app_data/$db.mdb" ] || sqlite3 "$S/app_data/$db.mdb" < "db/$db.sql"
+done
