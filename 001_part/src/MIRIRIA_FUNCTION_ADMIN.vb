@@ -85,7 +85,7 @@ Public Class MIRIRIA_FUNCTION_ADMIN
         Dim daoru As Integer
         With New MIRIRIA_FUNCTION
             If .show_tab_up = False Then
-                n = .show_tab_wr
+                n = Math.Min(.show_tab_wr, tab.Rows.Count)
             Else
                 daoru = .show_tab_r
                 n = tab.Rows.Count
@@ -135,7 +135,7 @@ Public Class MIRIRIA_FUNCTION_ADMIN
             Dim daoru As Integer
             With New MIRIRIA_FUNCTION
                 If .show_tab_up = False Then
-                    n = .show_tab_wr
+                    n = Math.Min(.show_tab_wr, tab.Rows.Count)
                 Else
                     daoru = .show_tab_r
                     n = tab.Rows.Count
