@@ -3,7 +3,8 @@
 # 18080), runs tests/Site.Tests against it, stops it, and ends with "N passed, N failed".
 set -uo pipefail
 cd "$(dirname "$0")"
-export PORT=${TEST_PORT:-18080} SITE_DIR=.run/testsite
+export PORT=${TEST_PORT:-18080}
+export SITE_DIR=.run/testsite-$PORT
 rm -rf "$SITE_DIR"
 ./build.sh || exit 1
 ./start.sh

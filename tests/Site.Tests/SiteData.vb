@@ -1,0 +1,58 @@
+Imports Xunit
+
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
+' The data every job rests on, laid once through the admin pages as an administrator would:
+' categories, subjects, grades, term 1 with its tables, and the three teachers of teacher.xls.
+Public Module SiteData
+    Public ReadOnly DataDir As String = IO.Path.Combine(AppContext.BaseDirectory, "data")
+    Private isReady As Boolean
+
+    Public Function Admin() As Browser
+        Dim b As New Browser()
+        b.Get("admin/admin_login.aspx")
+        b.Post("T_xingming", "admin", "T_mima", "admin888", "Btn_tijiao.x", "5")
+        Return b
+    End Function
+
+    Public Sub ImportTeachers(b As Browser)
+        b.Get("admin/t_docu.aspx")
+        b.Post("btn_up", "x")
+        b.Post(New Dictionary(Of String, String) From {{"btn_upfile", "x"}}, New Dictionary(Of String, String) From {{b.Field("f_up"), IO.Path.Combine(DataDir, "teacher.xls")}})
+        b.Post("Btn_daoru_info", "x")
+        Assert.Contains("导入正确：共有3人", b.Html)
+        b.Post("Btn_shengcheng", "x")
+        Assert.Contains("生成成功", b.Html)
+    End Sub
+
+    Public Sub Ready()
+        SyncLock DataDir
+            If isReady Then Return
+            Dim b = Admin()
+            b.Get("admin/ziyuan.aspx")
+            b.Post("t_bianhao", "1", "t_mingcheng", "教案", "Btn_add", "添加")
+            b.Post("t_bianhao", "2", "t_mingcheng", "课件", "Btn_add", "添加")
+            b.Get("admin/xueke.aspx")
+            b.Post("t_bianhao", "1", "t_mingcheng", "语文", "Btn_add", "添加")
+            b.Post("t_bianhao", "2", "t_mingcheng", "数学", "Btn_add", "添加")
+            b.Get("admin/nianji.aspx")
+            b.Post("t_bianhao", "1", "t_mingcheng", "一年级", "Btn_add", "添加")
+            b.Post("t_bianhao", "2", "t_mingcheng", "二年级", "Btn_add", "添加")
+            b.Get("admin/xueqi.aspx")
+            b.Post("t_xueqi", "1", "t_mingcheng", "第一学期", "t_zhoushu", "20", "Btn_add", "x")
+            b.Post("t_xueqi", "1", "t_mingcheng", "第一学期", "t_zhoushu", "20", "Btn_shengcheng", "x")
+            b.Post("t_xueqi", "1", "t_mingcheng", "第一学期", "t_zhoushu", "20", "btn_shengcheng_res_temp_top", "x")
+            ImportTeachers(b)
+            isReady = True
+        End SyncLock
+    End Sub
+
+    ' A teacher signed in through login.aspx.
+    Public Function Teacher(name As String, password As String) As Browser
+        Ready()
+        Dim b As New Browser()
+        b.Get("login.aspx")
+        b.Post("T_xingming", name, "T_mima", password, "Btn_tijiao.x", "5")
+        Return b
+    End Function
+End Module
