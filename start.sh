@@ -51,7 +51,9 @@ http {
   }
 }
 CONF
-PATH="$PWD/stubs:$PATH" ROSLYN_DIR="$(cat "$SITE/bin/roslyn.path")/tools/Roslyn472" MONO_IOMAP=all \
+# No restart when a page rewrites web.config (it aborted the writing request): the site's
+# ConfigSyncModule brings the new settings in instead (stubs/ConfigSync.vb).
+PATH="$PWD/stubs:$PATH" ROSLYN_DIR="$(cat "$SITE/bin/roslyn.path")/tools/Roslyn472" MONO_IOMAP=all MONO_MANAGED_WATCHER=disabled \
   setsid fastcgi-mono-server4 /applications=/:"$SITE" /socket=tcp:127.0.0.1:"$FCGI_PORT" \
   > "$RUN/fastcgi.log" 2>&1 < /dev/null &
 echo $! > "$RUN/fastcgi.pid"

@@ -167,7 +167,7 @@ Partial Public Class admin_muban
             da.Fill(ds, "excel_zidingyi")
             message.Text = miriria.Muban_input_zidingyi(ds.Tables("excel_zidingyi"))
             ds.Tables.Clear()
-            BindData()
+            BindData_zidingyi()
         Catch ee As Exception
             message.Text = "错误提示：" & ee.Message
             Exit Sub

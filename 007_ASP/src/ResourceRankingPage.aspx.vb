@@ -151,7 +151,7 @@ Public Class ResourceRankingPage
 
         temp = my_fun.Tongji_show_ZongShu_top(CInt(drop_xueqi.SelectedValue), num)
 
-        For star = 0 To num - 1 Step 1
+        For star = 0 To Math.Min(num, temp.Rows.Count) - 1 Step 1
 
 
             paihang += "<div class=""jbgd_block""><div>"
@@ -237,7 +237,7 @@ Public Class ResourceRankingPage
             lanmu += "<div id=""jbgd"">"
 
 
-            For star = 0 To num - 1 Step 1
+            For star = 0 To Math.Min(num, tempres.Rows.Count) - 1 Step 1
 
 
                 lanmu += "<div class=""jbgd_block""><div>"

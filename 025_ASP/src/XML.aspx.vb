@@ -67,7 +67,7 @@ Public Class XML_page
                 xNodeChildList = xelement.ChildNodes
                 If (xNodeChildList.Count > 0) Then
                     For Each xelem In xNodeChildList
-                        If xelem.Attributes("key").InnerXml.ToLower = xiangmu.Text.Trim Then
+                        If xelem.Attributes("key").InnerXml.ToLower = xiangmu.Text.Trim.ToLower Then
                             xelem.Attributes("value").Value = TextBox1.Text
                         End If
                     Next

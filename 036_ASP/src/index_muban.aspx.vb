@@ -52,6 +52,7 @@ Public Class admin_index_muban
         Dim di As New System.IO.DirectoryInfo(Server.MapPath("../images/index/src"))
 
         drop_banner.DataSource = di.GetFiles("*.jpg")
+        drop_banner.DataTextField = "Name" ' the file name (Mono's FileInfo.ToString gives the full path)
         drop_banner.DataBind()
     End Sub
 

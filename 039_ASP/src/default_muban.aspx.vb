@@ -44,6 +44,7 @@ Public Class admin_default_muban
         Dim di As New DirectoryInfo(Server.MapPath("../css/login/src"))
         Dim dfi() As FileInfo = di.GetFiles("*.jpg")
         drop_banner.DataSource = dfi
+        drop_banner.DataTextField = "Name" ' the file name (Mono's FileInfo.ToString gives the full path)
         drop_banner.DataBind()
     End Sub
 

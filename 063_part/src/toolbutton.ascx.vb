@@ -2,7 +2,8 @@
 Partial Public Class my_toolbutton
     Inherits System.Web.UI.UserControl
 
-    Protected Sub Page_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
+    ' On Init: a child control's Init runs before the page's Load, which reads the teacher's cookie.
+    Protected Sub Page_Init(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Init
         If Not New MIRIRIA_FUNCTION().IfLogined() Then
             Response.Redirect("../login.aspx")
         End If

@@ -23,10 +23,10 @@ Public Class Browser
     Public Function Post(fields As IDictionary(Of String, String), Optional files As IDictionary(Of String, String) = Nothing) As String
         Dim values As New Dictionary(Of String, String)
         For Each m As Match In Regex.Matches(Html, "<input[^>]*>", RegexOptions.IgnoreCase)
-            Dim name = Attr(m.Value, "name"), type = Attr(m.Value, "type").ToLower()
+            Dim name = Attr(m.Value, "name"), type = If(Attr(m.Value, "type"), "").ToLower()
             If name Is Nothing OrElse type = "submit" OrElse type = "image" OrElse type = "file" OrElse type = "button" Then Continue For
             If (type = "checkbox" OrElse type = "radio") AndAlso Not m.Value.ToLower().Contains("checked") Then Continue For
-            values(WebUtility.HtmlDecode(name)) = WebUtility.HtmlDecode(If(Attr(m.Value, "value"), ""))
+            values(WebUtility.HtmlDecode(name)) = WebUtility.HtmlDecode(If(Attr(m.Value, "value"), If(type = "checkbox", "on", "")))
         Next
         For Each m As Match In Regex.Matches(Html, "<select[^>]*name=""([^""]+)""[^>]*>(.*?)</select>", RegexOptions.IgnoreCase Or RegexOptions.Singleline)
             Dim opt = Regex.Match(m.Groups(2).Value, "<option[^>]*selected[^>]*value=""([^""]*)""|<option[^>]*value=""([^""]*)""[^>]*selected", RegexOptions.IgnoreCase)

@@ -3,7 +3,8 @@ Imports Xunit
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
 ' The data every job rests on, laid once through the admin pages as an administrator would:
-' categories, subjects, grades, term 1 with its tables, and the three teachers of teacher.xls.
+' categories, subjects, grades, the three teachers of teacher.xls, and term 1 with its tables
+' (tongji_1 copies the teachers, so they come first).
 Public Module SiteData
     Public ReadOnly DataDir As String = IO.Path.Combine(AppContext.BaseDirectory, "data")
     Private isReady As Boolean
@@ -38,11 +39,11 @@ Public Module SiteData
             b.Get("admin/nianji.aspx")
             b.Post("t_bianhao", "1", "t_mingcheng", "一年级", "Btn_add", "添加")
             b.Post("t_bianhao", "2", "t_mingcheng", "二年级", "Btn_add", "添加")
+            ImportTeachers(b)
             b.Get("admin/xueqi.aspx")
             b.Post("t_xueqi", "1", "t_mingcheng", "第一学期", "t_zhoushu", "20", "Btn_add", "x")
             b.Post("t_xueqi", "1", "t_mingcheng", "第一学期", "t_zhoushu", "20", "Btn_shengcheng", "x")
             b.Post("t_xueqi", "1", "t_mingcheng", "第一学期", "t_zhoushu", "20", "btn_shengcheng_res_temp_top", "x")
-            ImportTeachers(b)
             isReady = True
         End SyncLock
     End Sub
