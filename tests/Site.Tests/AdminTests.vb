@@ -4,19 +4,6 @@ Imports Xunit
 
 ' Helpers for the administrator's pages: grid rows, their edit boxes, the site folder.
 Public MustInherit Class AdminTestBase
-    ' The site folder the tests' site serves (SITE_DIR as test.sh and start.sh take it, relative to the repository).
-    Protected Shared Function SiteDir() As String
-        Dim root = AppContext.BaseDirectory
-        While root IsNot Nothing AndAlso Not IO.File.Exists(IO.Path.Combine(root, "App.vbproj"))
-            root = IO.Path.GetDirectoryName(root.TrimEnd(IO.Path.DirectorySeparatorChar))
-        End While
-        Return IO.Path.Combine(root, If(Environment.GetEnvironmentVariable("SITE_DIR"), "site"))
-    End Function
-
-    Protected Shared Function Unique(prefix As String) As String
-        Return prefix & Guid.NewGuid().ToString("N").Substring(0, 6)
-    End Function
-
     ' The grid row (<tr>) holding the text, or "" when no row holds it.
     Protected Shared Function Row(b As Browser, text As String) As String
         For Each m As Match In Regex.Matches(b.Html, "<tr[^>]*>(.*?)</tr>", RegexOptions.Singleline)

@@ -9,10 +9,6 @@ Public Class FrontTests
 
     ' ---- shared steps ----
 
-    Private Shared Function Uniq() As String
-        Return Guid.NewGuid().ToString("N").Substring(0, 6)
-    End Function
-
     Private Shared Function Enc(s As String) As String
         Return Uri.EscapeDataString(s)
     End Function
@@ -20,7 +16,7 @@ Public Class FrontTests
     ' Uploads a resource on my/res.aspx and returns its link (show_myres.aspx?...) as the
     ' teacher's resource list on tea_content.aspx gives it.
     Private Shared Function Upload(b As Browser, teacher As String, title As String, Optional category As String = "教案", Optional group As Boolean = False) As String
-        Dim file = IO.Path.Combine(IO.Path.GetTempPath(), "front_" & Uniq() & ".txt")
+        Dim file = IO.Path.Combine(IO.Path.GetTempPath(), "front_" & Unique("") & ".txt")
         IO.File.WriteAllText(file, "lesson " & title)
         Try
             b.Get("my/res.aspx")
@@ -151,7 +147,7 @@ Public Class FrontTests
         b.Get("index.aspx")
         b.Post("r_xianshileibie", "2", "r_grade", "1", "r_subject", "语文", "drop_zhouci", week, "Btn_show", "x")
         Dim before = IndexCount(b.Html, "张三")
-        Dim title = "首页" & Uniq(), notice = "通知" & Uniq()
+        Dim title = "首页" & Unique(""), notice = "通知" & Unique("")
         Upload(b, "张三", title)
         PostNotice(b, notice, "请各位老师准时参加")
 
@@ -179,7 +175,7 @@ Public Class FrontTests
     <Fact>
     Public Sub XmlPageChangesASettingAndTheIndexCornerBoxFollows()
         Dim b = SiteData.Teacher("张三", "pw1")
-        Dim plan = "个人计划" & Uniq()
+        Dim plan = "个人计划" & Unique("")
         PostPlan(b, plan, "第一周备课安排", False)                    ' level 0: a personal plan
         b.Get("index.aspx")
         Assert.Contains("<span id=""L_youxia_title"">教学计划</span>", b.Html)
@@ -197,7 +193,7 @@ Public Class FrontTests
     <Fact>
     Public Sub MarqueeLeadsToTheRankingPage()
         Dim b = SiteData.Teacher("王五", "pw3")
-        Dim title = "排" & Uniq()
+        Dim title = "排" & Unique("")
         Dim link = Upload(b, "王五", title, "课件")
         b.Get("doc.aspx?type=3&zh=" & Enc("王五") & "&bh=" & ResId(link) & "&score=1000")
         b.Get("index.aspx")
@@ -219,7 +215,7 @@ Public Class FrontTests
     <Fact>
     Public Sub ShowPageHasMottoAnnouncementLinksTabsAndCountsVisits()
         Dim z = SiteData.Teacher("张三", "pw1")
-        Dim motto = "学而不厌" & Uniq(), notice = "公告" & Uniq(), linkTitle = "L" & Uniq()
+        Dim motto = "学而不厌" & Unique(""), notice = "公告" & Unique(""), linkTitle = "L" & Unique("")
         z.Get("my/zuoyouming.aspx")
         z.Post("T_zuoyouming", motto, "Btn_save", "x")
         z.Get("my/gonggao.aspx")
@@ -248,7 +244,7 @@ Public Class FrontTests
     <Fact>
     Public Sub TeaContentListsATeachersAndTheGroupsResourcesPaged()
         Dim b = SiteData.Teacher("王五", "pw3")
-        Dim tag = Uniq()
+        Dim tag = Unique("")
         Dim groupTitle = "集体" & tag
         Upload(b, "王五", groupTitle, "课件", True)
         For i = 1 To 10
@@ -277,7 +273,7 @@ Public Class FrontTests
     <Fact>
     Public Sub ShowMyresOpensAResourceAndCountsTheRead()
         Dim z = SiteData.Teacher("张三", "pw1")
-        Dim title = "阅读" & Uniq()
+        Dim title = "阅读" & Unique("")
         Dim link = Upload(z, "张三", title)
         Dim v = SiteData.Teacher("李四", "pw2")
         v.Get(link)
@@ -294,7 +290,7 @@ Public Class FrontTests
     <Fact>
     Public Sub SavemyresSavesANewCopyOrAnEdit()
         Dim z = SiteData.Teacher("张三", "pw1")
-        Dim title = "编辑" & Uniq()
+        Dim title = "编辑" & Unique("")
         Dim link = Upload(z, "张三", title)
         Dim v = SiteData.Teacher("李四", "pw2")
         Try
@@ -334,7 +330,7 @@ Public Class FrontTests
     <Fact>
     Public Sub DocShowsDetailsCommentsAndTakesARating()
         Dim z = SiteData.Teacher("张三", "pw1")
-        Dim title = "详情" & Uniq()
+        Dim title = "详情" & Unique("")
         Dim id = ResId(Upload(z, "张三", title, "课件", True))
         Dim v = SiteData.Teacher("王五", "pw3")
         Dim q = "&zh=" & Enc("张三") & "&bh=" & id
@@ -355,11 +351,11 @@ Public Class FrontTests
     <Fact>
     Public Sub PinglunAddsAndDeletesACommentWithItsCounters()
         Dim z = SiteData.Teacher("张三", "pw1")
-        Dim id = ResId(Upload(z, "张三", "评论" & Uniq()))
+        Dim id = ResId(Upload(z, "张三", "评论" & Unique("")))
         Dim v = SiteData.Teacher("李四", "pw2")
         Dim total = MyCommentTotal(v)
         Dim q = "&zh=" & Enc("张三") & "&bh=" & id
-        Dim text = "评" & Uniq() & "写得很好"
+        Dim text = "评" & Unique("") & "写得很好"
         Assert.StartsWith("OK", v.Get("pinglun_add_del.aspx?type=1010&name=" & Enc("张三") & "&ID=" & id & "&comment=" & Enc(text)))
         v.Get("doc.aspx?type=1" & q)
         Assert.Equal("1", DocField(v.Html, "评论次数"))
@@ -382,7 +378,7 @@ Public Class FrontTests
     Public Sub TeaLiuyanLeavesAndDeletesAMessage()
         Dim v = SiteData.Teacher("王五", "pw3")
         v.Get("tea_liuyan.aspx?tea=" & Enc("张三"))
-        Dim text = "留言" & Uniq() & "周五教研"
+        Dim text = "留言" & Unique("") & "周五教研"
         v.Post("T_liu", text, "btn_liu", "x")
         Assert.Contains("提示：添加正确", v.Html)
         Dim del = Regex.Match(v.Html, text & "<br><font style=""font-weight: bold"">王五</font>[^<]*<a href=(tea_liuyan\.aspx\?tea=张三&id=\d+)>")
@@ -414,7 +410,7 @@ Public Class FrontTests
     <Fact>
     Public Sub NoticesShowOneAndAll()
         Dim b = SiteData.Teacher("张三", "pw1")
-        Dim title = "通知" & Uniq()
+        Dim title = "通知" & Unique("")
         Dim id = PostNotice(b, title, "周三下午开会")
         b.Get("show_tongzhi.aspx?id=" & id)
         Assert.Contains("<b>标题：</b>" & title & "<br><b>发布：</b>张三", b.Html)
@@ -427,7 +423,7 @@ Public Class FrontTests
     <Fact>
     Public Sub PlansListedByTypeLevelTermAndShownOne()
         Dim b = SiteData.Teacher("张三", "pw1")
-        Dim title = "校计划" & Uniq()
+        Dim title = "校计划" & Unique("")
         Dim id = PostPlan(b, title, "学校教学工作安排", True)      ' level 3: school
         b.Get("show_jihua_all.aspx")
         b.Post("radio_leibie", "计划", "radio_jibie", "学校", "btn_show", "x")
@@ -444,7 +440,7 @@ Public Class FrontTests
     <Fact>
     Public Sub LinksShowOwnSubjectAndAll()
         Dim z = SiteData.Teacher("张三", "pw1")
-        Dim title = "L" & Uniq()
+        Dim title = "L" & Unique("")
         AddLink(z, title, "http://example.org/" & title)
         z.Get("show_link.aspx")
         Assert.Contains("张三老师提供的资源链接：", z.Html)
@@ -463,7 +459,7 @@ Public Class FrontTests
     <Fact>
     Public Sub ResMainListsAndSearchesTitles()
         Dim b = SiteData.Teacher("张三", "pw1")
-        Dim title = "浏览" & Uniq()
+        Dim title = "浏览" & Unique("")
         Upload(b, "张三", title)
         b.Get("res_main.aspx")
         Assert.Matches("<span id=""l_sm"">\[第一学期\]\[二年级\]\[语文\]\[全学期\]\[共\d+条\]", b.Html)
@@ -482,7 +478,7 @@ Public Class FrontTests
     <Fact>
     Public Sub TestPageListsTitlesContainingOne()
         Dim b = SiteData.Teacher("李四", "pw2")
-        Dim title = "T1" & Uniq()
+        Dim title = "T1" & Unique("")
         Upload(b, "李四", title)
         b.Get("test.aspx")
         Assert.Contains("<td>" & title & "</td>", b.Html)
@@ -491,7 +487,7 @@ Public Class FrontTests
     <Fact>
     Public Sub DayinAddsToThePrintListAndShowsIt()
         Dim b = SiteData.Teacher("李四", "pw2")
-        Dim title = "打印" & Uniq(), addr = "2026/1/" & Uniq() & ".doc"
+        Dim title = "打印" & Unique(""), addr = "2026/1/" & Unique("") & ".doc"
         Assert.StartsWith("OK", b.Get("dayin_1.aspx?name=" & Enc("李四") & "&url=" & Enc(addr) & "&title=" & Enc(title)))
         b.Get("dayin.aspx")
         Assert.Contains("<a href=dayin_2.aspx?id=" & addr & " target=_blank>" & title & "<br>[点此准备打印>>>]</a>", b.Html)
@@ -519,7 +515,7 @@ Public Class FrontTests
     Public Sub UploadOverTheLimitShowsError413Page()
         Dim b = SiteData.Teacher("张三", "pw1")
         b.Get("my/res.aspx")
-        Dim file = IO.Path.Combine(IO.Path.GetTempPath(), "front_big_" & Uniq() & ".txt")
+        Dim file = IO.Path.Combine(IO.Path.GetTempPath(), "front_big_" & Unique("") & ".txt")
         IO.File.WriteAllBytes(file, New Byte(21 * 1024 * 1024 - 1) {})
         Try
             b.Post(New Dictionary(Of String, String) From {{"t_biaoti", "太大的文件"}, {"btn_add", "x"}}, New Dictionary(Of String, String) From {{b.Field("up"), file}})

@@ -1,3 +1,4 @@
+Imports System.Diagnostics
 Imports Xunit
 
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
@@ -47,6 +48,27 @@ Public Module SiteData
             isReady = True
         End SyncLock
     End Sub
+
+    ' The site folder the tests' site serves (SITE_DIR, as test.sh and start.sh take it, relative to the repository).
+    Public Function SiteDir() As String
+        Dim root = AppContext.BaseDirectory
+        While root IsNot Nothing AndAlso Not IO.File.Exists(IO.Path.Combine(root, "App.vbproj"))
+            root = IO.Path.GetDirectoryName(root.TrimEnd(IO.Path.DirectorySeparatorChar))
+        End While
+        Return IO.Path.Combine(root, If(Environment.GetEnvironmentVariable("SITE_DIR"), "site"))
+    End Function
+
+    ' One query on a site database (SQLite files named .mdb) through the sqlite3 tool.
+    Public Function Sql(db As String, query As String) As String
+        Dim p = Process.Start(New ProcessStartInfo("sqlite3", {IO.Path.Combine(SiteDir(), "app_data", db & ".mdb"), query}) With {.RedirectStandardOutput = True})
+        Dim text = p.StandardOutput.ReadToEnd()
+        p.WaitForExit()
+        Return text.Trim()
+    End Function
+
+    Public Function Unique(prefix As String) As String
+        Return prefix & Guid.NewGuid().ToString("N").Substring(0, 6)
+    End Function
 
     ' A teacher signed in through login.aspx.
     Public Function Teacher(name As String, password As String) As Browser

@@ -10,33 +10,7 @@ Public Class TeacherTests
 
     Public Sub New()
         SiteData.Ready()
-        ' tongji_1 is a copy of t_docu made with the term: made before the teachers came, it has no row for
-        ' them and every upload fails ("错误:更新统计表！"); the administrator makes it again, as after an import.
-        If Sql("main", "select count(*) from tongji_1") = "0" Then
-            Dim a = SiteData.Admin()
-            a.Get("admin/xueqi.aspx")
-            a.Post("t_xueqi", "1", "t_mingcheng", "第一学期", "t_zhoushu", "20", "Btn_delete", "x")
-            a.Post("t_xueqi", "1", "t_mingcheng", "第一学期", "t_zhoushu", "20", "Btn_shengcheng", "x")
-            Assert.Contains("创建成功！", a.Html)
-        End If
     End Sub
-
-    ' The site folder the tests' site serves (SITE_DIR, as test.sh and start.sh take it, relative to the repository).
-    Private Shared Function SiteDir() As String
-        Dim root = AppContext.BaseDirectory
-        While root IsNot Nothing AndAlso Not IO.File.Exists(IO.Path.Combine(root, "App.vbproj"))
-            root = IO.Path.GetDirectoryName(root.TrimEnd(IO.Path.DirectorySeparatorChar))
-        End While
-        Return IO.Path.Combine(root, If(Environment.GetEnvironmentVariable("SITE_DIR"), "site"))
-    End Function
-
-    ' One query on a site database (SQLite files named .mdb) through the sqlite3 tool.
-    Private Shared Function Sql(db As String, query As String) As String
-        Dim p = Process.Start(New ProcessStartInfo("sqlite3", {IO.Path.Combine(SiteDir(), "app_data", db & ".mdb"), query}) With {.RedirectStandardOutput = True})
-        Dim text = p.StandardOutput.ReadToEnd()
-        p.WaitForExit()
-        Return text.Trim()
-    End Function
 
     Private Shared Function Span(b As Browser, id As String) As String
         Return Regex.Match(b.Html, "<span id=""" & id & """[^>]*>(.*?)</span>", RegexOptions.Singleline).Groups(1).Value
@@ -50,10 +24,6 @@ Public Class TeacherTests
 
     Private Shared Function Files(field As String, path As String) As Dictionary(Of String, String)
         Return New Dictionary(Of String, String) From {{field, path}}
-    End Function
-
-    Private Shared Function Unique(prefix As String) As String
-        Return prefix & Guid.NewGuid().ToString("N").Substring(0, 6)
     End Function
 
     ' A GET that reports the status and Location without following redirects (the outside host is never reached).
