@@ -57,5 +57,5 @@ PATH="$PWD/stubs:$PATH" ROSLYN_DIR="$(cat "$SITE/bin/roslyn.path")/tools/Roslyn4
   setsid fastcgi-mono-server4 /applications=/:"$SITE" /socket=tcp:127.0.0.1:"$FCGI_PORT" \
   > "$RUN/fastcgi.log" 2>&1 < /dev/null &
 echo $! > "$RUN/fastcgi.pid"
-nginx -c "$RUN/nginx.conf" -p "$RUN" 2>/dev/null
+nginx -c "$RUN/nginx.conf" -p "$RUN"
 echo "http://127.0.0.1:$PORT/"

@@ -246,6 +246,7 @@ Public Class AdminDataTests
         b.Post("t_bianhao", "9", "t_mingcheng", name, "Btn_add", "添加")
         Assert.Equal("提示：影响数据行数1", Span(b, "message"))
         Assert.Equal({"9", name}, Cells(Row(b, name)).Skip(2).Take(2))
+        Assert.Matches("<input[^>]*value=""9""[^>]*/><label[^>]*>" & name & "<", SiteData.Teacher("李四", "pw2").Get("index.aspx"))
         EditRow(b, name, "8", renamed)
         Assert.Equal("提示：影响数据行数1", Span(b, "message"))
         Assert.Equal({"8", renamed}, Cells(Row(b, renamed)).Skip(2).Take(2))
