@@ -32,7 +32,7 @@ done <<'LIST'
 066_part/src/nianji.aspx admin/nianji.aspx
 LIST
 [ -f $S/web.config ] || cp web.config $S/web.config
-cp -rn site_files/. "$S/"   # blank placeholders of the art the template pages list and copy
+cp -rn site_files/. "$S/"   # the template sheet, blank placeholders of the art the template pages list and copy
 # The folders the site writes to, and any missing database made from its schema.
 mkdir -p "$S"/{app_data,upload/{teacher,muban,tongzhi,jihua},uploadfile,photo_temp,photo_small,photo,images/index,css/login}
 for db in main subject print tea; do

@@ -23,6 +23,8 @@ error_log $RUN/nginx.log;
 events {}
 http {
   access_log off;
+  charset utf-8;          # Mono sends pages without one; uploaded files keep theirs
+  charset_types text/html;
   client_body_temp_path $RUN/tmp;
   fastcgi_temp_path $RUN/tmp;
   proxy_temp_path $RUN/tmp;

@@ -35,7 +35,7 @@ Public Class my_mypic
                     Message.Text = "错误提示：" & xingming & "老师：文件太大(请小于" & upfilemaxsize.ToString() & "M)；您的上传：" & fileSize.ToString() & "M"
                 Else
                     proff = xingming
-                    proff = proff & fileExtention
+                    proff = proff & fileExtention.ToLower
                     If String.IsNullOrEmpty(xingming) OrElse proff <> System.IO.Path.GetFileName(proff) Then
                         Message.Text = "错误提示：" & xingming & "老师：文件名不符合要求！"
                         jindu.Visible = False

@@ -15,7 +15,7 @@ Public Class admin_admin_login
         Dim u, p As String
         u = T_xingming.Text.Trim().ToLower
         p = T_mima.Text.Trim
-        If (u.ToLower = System.Configuration.ConfigurationManager.AppSettings("SuperUser").ToLower) And (p.ToLower = System.Configuration.ConfigurationManager.AppSettings("SuperPass")) Then
+        If (u.ToLower = System.Configuration.ConfigurationManager.AppSettings("SuperUser").ToLower) And (p.ToLower = System.Configuration.ConfigurationManager.AppSettings("SuperPass").ToLower) Then
             Response.Cookies("admin").Expires = Now.AddDays(1)
             Response.Cookies("admin")("logined") = "true"
             L_wrong.Text = "登陆成功！"

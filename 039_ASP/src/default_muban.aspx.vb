@@ -31,7 +31,7 @@ Public Class admin_default_muban
             filename = "bk_di.jpg"
             File.Copy(Path_old & filename, Path_new & filename, True)
             filename = "BTN_LOGIN.jpg"
-            File.Copy(Path_old & filename, Path_new & filename, True)
+            File.Copy(Path_old & filename, Path_new & filename.ToLower, True)
             filename = "css.css"
             File.Copy(Path_old & filename, Path_new & filename, True)
             l_show.Text = "提示：保存成功！"

@@ -42,16 +42,10 @@ Public MustInherit Class AdminTestBase
         Return WebUtility.HtmlDecode(Regex.Match(tag, "value=""([^""]*)""").Groups(1).Value)
     End Function
 
-    Protected Shared Sub PlaceTemplateSheet()
-        ' admin/muban.aspx has no upload: the administrator saves the sheet as upload/muban/muban.xls.
-        IO.File.Copy(IO.Path.Combine(SiteData.DataDir, "muban.xls"), IO.Path.Combine(SiteDir(), "upload", "muban", "muban.xls"), True)
-    End Sub
-
     ' admin/index_muban.aspx lists the custom templates (and fails on an empty list): import them if missing.
     Protected Shared Sub EnsureCustomTemplates(b As Browser)
         b.Get("admin/index_muban.aspx")
         If b.Html.Contains("value=""1280_1024""") Then Return
-        PlaceTemplateSheet()
         b.Get("admin/muban.aspx")
         b.Post("btn_clear_info_zidingyi", "x")
         b.Post("btn_daoru_info_zidingyi", "x")
@@ -286,11 +280,14 @@ Public Class AdminSettingsTests
     Public Sub TemplatesAreCheckedImportedShownAndCleared()
         Dim sheet = IO.Path.Combine(SiteDir(), "upload", "muban", "muban.xls")
         Dim b = SiteData.Admin()
-        If IO.File.Exists(sheet) Then IO.File.Delete(sheet)
         b.Get("admin/muban.aspx")
-        b.Post("Btn_yanzheng", "x")
+        IO.File.Move(sheet, sheet & ".away")
+        Try
+            b.Post("Btn_yanzheng", "x")
+        Finally
+            IO.File.Move(sheet & ".away", sheet)
+        End Try
         Assert.StartsWith("文件没找到或者你已经打开！", Span(b, "message"))
-        PlaceTemplateSheet()
         b.Post("Btn_yanzheng", "x")
         Assert.Equal("数据列提示<br>颜色√<br>编号√<br>名称√<br>主题√<br>【正确提示：验证通过！】", Span(b, "message"))
         b.Post("btn_yanzheng_zidingyi", "x")
@@ -355,7 +352,10 @@ Public Class AdminSettingsTests
 
     <Fact>
     Public Sub LoginThemeCopiesItsFourFiles()
-        Dim files = {"bk.jpg", "bk_di.jpg", "BTN_LOGIN.jpg", "css.css"}.Select(Function(f) IO.Path.Combine(SiteDir(), "css", "login", f)).ToArray()
+        Dim files = {"bk.jpg", "bk_di.jpg", "btn_login.jpg", "css.css"}.Select(Function(f) IO.Path.Combine(SiteDir(), "css", "login", f)).ToArray()
+        Dim button As New Browser()
+        button.Get("css/login/btn_login.jpg")
+        Assert.Equal("image/jpeg", button.ContentType)          ' Default.aspx's button, shipped before any theme
         For Each f In files
             If IO.File.Exists(f) Then IO.File.Delete(f)
         Next
@@ -365,6 +365,8 @@ Public Class AdminSettingsTests
         b.Post("drop_banner", "blue.jpg", "btn_zidingyi_save", "x")
         Assert.Equal("提示：保存成功！", Span(b, "l_show"))
         Assert.All(files, Sub(f) Assert.True(IO.File.Exists(f), f))
+        button.Get("css/login/btn_login.jpg")
+        Assert.Equal("image/jpeg", button.ContentType)
     End Sub
 
     <Fact>
@@ -430,9 +432,9 @@ Public Class AdminSettingsTests
         b.Post("t_xin", "abcd1", "t_xin2", "abcd2", "btn_save", "x")
         Assert.Equal("错误：两次密码不同！", Span(b, "l_msg"))
         Try
-            b.Post("t_xin", "newpass7", "t_xin2", "newpass7", "btn_save", "x")
+            b.Post("t_xin", "NewPass7", "t_xin2", "NewPass7", "btn_save", "x")
             Assert.Equal("提示：修改完成！", Span(b, "l_msg"))
-            Assert.True(signIn("newpass7"))
+            Assert.True(signIn("NewPass7"))
             Assert.False(signIn("admin888"))
         Finally
             b.Get("admin/mima.aspx")

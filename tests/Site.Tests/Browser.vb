@@ -9,6 +9,7 @@ Public Class Browser
     Private ReadOnly client As HttpClient
     Public Url As String
     Public Html As String
+    Public ContentType As String
 
     Public Sub New()
         client = New HttpClient(New HttpClientHandler With {.CookieContainer = Cookies, .AllowAutoRedirect = True}) With {.Timeout = TimeSpan.FromMinutes(3)}
@@ -79,6 +80,7 @@ Public Class Browser
         Using response = client.SendAsync(request).Result
             Url = response.RequestMessage.RequestUri.ToString()
             Html = response.Content.ReadAsStringAsync().Result
+            ContentType = response.Content.Headers.ContentType?.ToString()
             Return Html
         End Using
     End Function

@@ -129,6 +129,7 @@ Public Class FrontTests
     Public Sub LoginPanelWelcomesAndSignsOut()
         Dim b = SiteData.Teacher("李四", "pw2")
         Assert.Contains("欢迎您的到来：李四老师", b.Html)
+        Assert.Equal("text/html; charset=utf-8", b.ContentType)
         Assert.Contains("【进入我的备课簿】", b.Html)
         b.Post("ImageButton1.x", "3")
         Assert.Contains("成功退出！", b.Html)

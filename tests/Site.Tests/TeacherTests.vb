@@ -174,10 +174,11 @@ Public Class TeacherTests
         t.Get("my/mypic.aspx")
         t.Post(New Dictionary(Of String, String) From {{"btn_add", "x"}}, Files("up", TextFile("x", ".gif")))
         Assert.Contains("王五老师：上传文件不符合格式要求！", Span(t, "Message"))
-        t.Post(New Dictionary(Of String, String) From {{"btn_add", "x"}}, Files("up", IO.Path.Combine(SiteData.DataDir, "photo.jpg")))
+        t.Post(New Dictionary(Of String, String) From {{"btn_add", "x"}}, Files("up", IO.Path.Combine(SiteData.DataDir, "IMG_0042.JPG")))
         Assert.Equal("", Span(t, "Message"))
         Assert.Contains("<img src=""../photo/王五.jpg""", t.Html)
-        ' photo.jpg is 40x30: scaled to 150 and 80 wide, keeping its shape.
+        Assert.Equal(HttpStatusCode.OK, RawGet(t, "photo/王五.jpg").StatusCode)
+        ' IMG_0042.JPG is 40x30: scaled to 150 and 80 wide, keeping its shape.
         Assert.Equal("150x112", JpegSize(IO.File.ReadAllBytes(IO.Path.Combine(SiteDir(), "photo", "王五.jpg"))))
         Assert.Equal("80x60", JpegSize(IO.File.ReadAllBytes(IO.Path.Combine(SiteDir(), "photo_small", "王五.jpg"))))
     End Sub
@@ -199,8 +200,7 @@ Public Class TeacherTests
         Dim t = SiteData.Teacher("张三", "pw1")
         t.Get("my/style.aspx")
         If Not t.Html.Contains("zhuti=") Then
-            ' The administrator puts muban.xls in upload/muban/ (the page has no upload) and imports it.
-            IO.File.Copy(IO.Path.Combine(SiteData.DataDir, "muban.xls"), IO.Path.Combine(SiteDir(), "upload", "muban", "muban.xls"), True)
+            ' The administrator imports the shipped upload/muban/muban.xls.
             Dim a = SiteData.Admin()
             a.Get("admin/muban.aspx")
             a.Post("Btn_daoru_info", "x")
