@@ -23,8 +23,8 @@ error_log $RUN/nginx.log;
 events {}
 http {
   access_log off;
-  charset utf-8;          # Mono sends pages without one; uploaded files keep theirs
-  charset_types text/html;
+  charset utf-8;          # Mono labels pages text/html with no charset
+  charset_types "";       # text/html alone (always in the list): uploaded files keep theirs
   client_body_temp_path $RUN/tmp;
   fastcgi_temp_path $RUN/tmp;
   proxy_temp_path $RUN/tmp;
