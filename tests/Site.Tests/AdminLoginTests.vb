@@ -3,18 +3,14 @@ Imports Xunit
 Public Class AdminLoginTests
     <Fact>
     Public Sub AdminSignsInAndLandsOnInit()
-        Dim b As New Browser()
-        b.Get("admin/admin_login.aspx")
-        b.Post("T_xingming", "admin", "T_mima", "admin888", "Btn_tijiao.x", "5")
+        Dim b = SiteData.Admin()
         Assert.EndsWith("/admin/init.aspx", b.Url)
         Assert.Equal("logined=true", b.CookieValue("admin"))
     End Sub
 
     <Fact>
     Public Sub WrongPasswordShowsTheError()
-        Dim b As New Browser()
-        b.Get("admin/admin_login.aspx")
-        b.Post("T_xingming", "admin", "T_mima", "nope", "Btn_tijiao.x", "5")
+        Dim b = SiteData.Admin("nope")
         Assert.Contains("错误：检查用户名和密码是否正确!", b.Html)
         Assert.Null(b.CookieValue("admin"))
     End Sub

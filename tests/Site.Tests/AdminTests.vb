@@ -419,12 +419,7 @@ Public Class AdminSettingsTests
     <Fact>
     Public Sub AdminPasswordIsChanged()
         Dim b = SiteData.Admin()
-        Dim signIn = Function(password As String)
-                         Dim c As New Browser()
-                         c.Get("admin/admin_login.aspx")
-                         c.Post("T_xingming", "admin", "T_mima", password, "Btn_tijiao.x", "5")
-                         Return c.Url.EndsWith("/admin/init.aspx")
-                     End Function
+        Dim signIn = Function(password As String) SiteData.Admin(password).Url.EndsWith("/admin/init.aspx")
         b.Get("admin/mima.aspx")
         Assert.Equal("用户名：admin", Span(b, "l_user"))
         b.Post("t_xin", "abc", "t_xin2", "abc", "btn_save", "x")

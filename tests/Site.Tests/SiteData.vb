@@ -10,10 +10,11 @@ Public Module SiteData
     Public ReadOnly DataDir As String = IO.Path.Combine(AppContext.BaseDirectory, "data")
     Private isReady As Boolean
 
-    Public Function Admin() As Browser
+    ' The administrator signed in through admin/admin_login.aspx (or refused, with a wrong password).
+    Public Function Admin(Optional password As String = "admin888") As Browser
         Dim b As New Browser()
         b.Get("admin/admin_login.aspx")
-        b.Post("T_xingming", "admin", "T_mima", "admin888", "Btn_tijiao.x", "5")
+        b.Post("T_xingming", "admin", "T_mima", password, "Btn_tijiao.x", "5")
         Return b
     End Function
 
