@@ -31,7 +31,8 @@ done <<'LIST'
 065_part/src/show_jihua.aspx show_jihua.aspx
 066_part/src/nianji.aspx admin/nianji.aspx
 LIST
-[ -f $S/web.config ] || cp web.config $S/web.config
+# The site's own machineKey, made with its web.config: it keys the sign-in cookies' sign.
+[ -f $S/web.config ] || sed "s|<system.web>|&\n    <machineKey validationKey=\"$(od -An -tx1 -N64 /dev/urandom | tr -d ' \n')\" />|" web.config > $S/web.config
 cp -rn site_files/. "$S/"   # the template sheet, blank placeholders of the art the template pages list and copy
 # The folders the site writes to, and any missing database made from its schema.
 mkdir -p "$S"/{app_data,upload/{teacher,muban,tongzhi,jihua},uploadfile,photo_temp,photo_small,photo,images/index,css/login}

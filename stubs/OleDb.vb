@@ -99,6 +99,7 @@ Namespace System.Data.OleDb
     Public Class OleDbCommand
         Public Property CommandText As String = ""
         Public Property Connection As OleDbConnection
+        Public ReadOnly Property Parameters As New OleDbParameterCollection()
 
         Public Sub New()
         End Sub
@@ -121,7 +122,7 @@ Namespace System.Data.OleDb
         Public Function ExecuteNonQuery() As Integer
             CheckOpen("ExecuteNonQuery")
             If Connection.Db Is Nothing Then Throw New OleDbException("Operation must use an updateable query.")
-            Return JetEngine.NonQuery(Connection.Db, CommandText)
+            Return JetEngine.NonQuery(Connection.Db, BoundText())
         End Function
 
         Public Function ExecuteScalar() As Object
@@ -133,8 +134,51 @@ Namespace System.Data.OleDb
 
         ' A SELECT gives its rows; any other statement is run and gives Nothing.
         Friend Function RunSelect(ByVal withTies As Boolean) As JetResult
-            If Connection.Db Is Nothing Then Return ExcelSource.Query(Connection.ExcelPath, CommandText)
-            Return JetEngine.Query(Connection.Db, CommandText, withTies)
+            If Connection.Db Is Nothing Then Return ExcelSource.Query(Connection.ExcelPath, BoundText())
+            Return JetEngine.Query(Connection.Db, BoundText(), withTies)
+        End Function
+
+        ' The text with each ? outside quotes replaced, in order, by its parameter as a literal.
+        Private Function BoundText() As String
+            If Parameters.Values.Count = 0 Then Return CommandText
+            Dim sb As New Global.System.Text.StringBuilder()
+            Dim quote As Char = Nothing
+            Dim k As Integer = 0
+            For Each c As Char In CommandText
+                If quote <> Nothing Then
+                    If c = quote Then quote = Nothing
+                    sb.Append(c)
+                ElseIf c = "?"c Then
+                    Dim v As Object = Parameters.Values(k)
+                    k += 1
+                    If v Is Nothing OrElse TypeOf v Is DBNull Then
+                        sb.Append("NULL")
+                    ElseIf TypeOf v Is DateTime Then
+                        sb.Append("'" & CDate(v).ToString("yyyy-MM-dd HH:mm:ss", Global.System.Globalization.CultureInfo.InvariantCulture) & "'")
+                    ElseIf TypeOf v Is Boolean Then
+                        sb.Append(If(CBool(v), "-1", "0"))
+                    ElseIf TypeOf v Is String OrElse TypeOf v Is Char Then
+                        sb.Append("'" & v.ToString().Replace("'", "''") & "'")
+                    Else
+                        sb.Append(Convert.ToString(v, Global.System.Globalization.CultureInfo.InvariantCulture))
+                    End If
+                Else
+                    If c = "'"c OrElse c = """"c OrElse c = "`"c Then quote = c
+                    If c = "["c Then quote = "]"c
+                    sb.Append(c)
+                End If
+            Next
+            Return sb.ToString()
+        End Function
+    End Class
+
+    ' Positional parameters (?), as Jet takes them; names are not used.
+    Public Class OleDbParameterCollection
+        Friend Values As New List(Of Object)
+
+        Public Function AddWithValue(ByVal parameterName As String, ByVal value As Object) As Object
+            Values.Add(value)
+            Return value
         End Function
     End Class
 

@@ -676,6 +676,7 @@ Public Class MIRIRIA_FUNCTION
             System.Web.HttpContext.Current.Response.Cookies("mycount")("bianhao") = ds_login.Rows(0).Item("编号")
             System.Web.HttpContext.Current.Response.Cookies("mycount")("zhouci") = Bind_zhouci_nowweek()
             System.Web.HttpContext.Current.Response.Cookies("mycount")("logined") = "true"
+            System.Web.HttpContext.Current.Response.Cookies("mycount")("sign") = SignInCookieModule.Sign(System.Web.HttpContext.Current.Response.Cookies("mycount"))
             System.Web.HttpContext.Current.Request.Cookies.Set(System.Web.HttpContext.Current.Response.Cookies("mycount")) ' ASP.NET shows a new response cookie in Request.Cookies; Mono does not
 
             Login = ""

@@ -18,6 +18,7 @@ Public Class admin_admin_login
         If (u.ToLower = System.Configuration.ConfigurationManager.AppSettings("SuperUser").ToLower) And (p.ToLower = System.Configuration.ConfigurationManager.AppSettings("SuperPass").ToLower) Then
             Response.Cookies("admin").Expires = Now.AddDays(1)
             Response.Cookies("admin")("logined") = "true"
+            Response.Cookies("admin")("sign") = SignInCookieModule.Sign(Response.Cookies("admin"))
             L_wrong.Text = "登陆成功！"
             Response.Redirect("init.aspx")
         Else

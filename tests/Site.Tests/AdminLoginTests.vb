@@ -5,7 +5,7 @@ Public Class AdminLoginTests
     Public Sub AdminSignsInAndLandsOnInit()
         Dim b = SiteData.Admin()
         Assert.EndsWith("/admin/init.aspx", b.Url)
-        Assert.Equal("logined=true", b.CookieValue("admin"))
+        Assert.StartsWith("logined=true&sign=", b.CookieValue("admin"))
     End Sub
 
     <Fact>
@@ -18,6 +18,10 @@ Public Class AdminLoginTests
     <Fact>
     Public Sub AdminPageWithoutCookieSendsToLogin()
         Dim b As New Browser()
+        b.Get("admin/sys.aspx")
+        Assert.EndsWith("/admin/admin_login.aspx", b.Url)
+        ' A cookie the site did not sign is no sign-in.
+        b.Cookies.Add(New Uri(Browser.BaseUrl), New Net.Cookie("admin", "logined=true"))
         b.Get("admin/sys.aspx")
         Assert.EndsWith("/admin/admin_login.aspx", b.Url)
     End Sub

@@ -43,6 +43,8 @@ Public Class TeacherTests
             Assert.Contains("<a href=""jihua.aspx"">计划总结</a>", html)
         Next
         Dim visitor As New Browser()
+        ' A cookie the site did not sign is no sign-in.
+        visitor.Cookies.Add(New Uri(Browser.BaseUrl), New Cookie("mycount", Regex.Replace(t.CookieValue("mycount"), "jibie=\d+", "jibie=9")))
         For Each p In MyPages
             visitor.Get("my/" & p & ".aspx")
             Assert.EndsWith("/login.aspx", visitor.Url)
