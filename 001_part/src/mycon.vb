@@ -82,6 +82,7 @@ Public Class mycon
             cn.Open()
             com.CommandText = str_query
             da.SelectCommand = com
+            ds.Tables.Clear()
             da.Fill(ds, "tab")
             Return ds.Tables("tab").DefaultView
         Finally '不加此语句则在不加catch的情况下会报错。
@@ -91,11 +92,16 @@ Public Class mycon
 
     Function tab_query_table(ByVal str_query As String) As System.Data.DataTable
         '单表查询模块
-        cn.Open()
-        com.CommandText = str_query
-        da.SelectCommand = com
-        da.Fill(ds, "tab_scalar")
-        Return ds.Tables("tab_scalar")
+        Try
+            cn.Open()
+            com.CommandText = str_query
+            da.SelectCommand = com
+            ds.Tables.Clear()
+            da.Fill(ds, "tab_scalar")
+            Return ds.Tables("tab_scalar")
+        Finally
+            cn.Close()
+        End Try
     End Function
 
     Function tab_query_int(ByVal str_query As String) As Integer
@@ -164,7 +170,9 @@ Public Class mycon
         cn.Open()
         com.CommandText = str_subject
         da.SelectCommand = com
+        ds.Tables.Clear()
         da.Fill(ds, "subject")
+        cn.Close()
         ddl_test.Items.Clear()
         For i As Integer = 0 To ds.Tables("subject").Rows.Count - 1
             ddl_li = New ListItem
