@@ -354,7 +354,7 @@ Public Class MIRIRIA_FUNCTION
         Dim i As Integer
         For i = 0 To dt_pl.Rows.Count - 1
             Tem_pl = Tem_pl + "<hr  size=""1"" style=""border:1px #cccccc dotted;width:100%;""/>"
-            Tem_pl = Tem_pl + dt_pl.Rows(i).Item("内容")
+            Tem_pl = Tem_pl + System.Web.HttpUtility.HtmlEncode(dt_pl.Rows(i).Item("内容"))
             Tem_pl = Tem_pl + "<br><br>"
             Tem_pl = Tem_pl + "<img width=""50"" height=""50"" class=""photo_small"" src=""photo_small/" + dt_pl.Rows(i).Item("留言人") + ".jpg"">"
             Tem_pl = Tem_pl + "<span style=""font-weight: bold; font-size: 14px; color: #000000"">" + Convert.ToString(dt_pl.Rows(i).Item("留言人")) + "</span>"
@@ -465,7 +465,7 @@ Public Class MIRIRIA_FUNCTION
         Dim i As Integer
         For i = 0 To dt_pl.Rows.Count - 1
             Tem_pl = Tem_pl & "<hr  size=""1"" style=""border:1px #cccccc dotted;width:100%;""/>"
-            Tem_pl = Tem_pl + dt_pl.Rows(i).Item("内容")
+            Tem_pl = Tem_pl + System.Web.HttpUtility.HtmlEncode(dt_pl.Rows(i).Item("内容"))
             Tem_pl = Tem_pl + "<br>"
             Tem_pl = Tem_pl + "<font style=""font-weight: bold"">" & Convert.ToString(dt_pl.Rows(i).Item("留言人")) & "</font>" _
           & "       " & Convert.ToString(dt_pl.Rows(i).Item("时间")) & "<a href=tea_liuyan.aspx?tea=" & xm.Trim & "&id=" _
@@ -493,7 +493,7 @@ Public Class MIRIRIA_FUNCTION
         Else
             Dim i As Integer
             For i = 0 To dt_pl.Rows.Count - 1
-                Tem_pl = Tem_pl + "<b>[内容]</b>" + dt_pl.Rows(i).Item("内容") + "<br><b>[时间]</b>" + Convert.ToString(dt_pl.Rows(i).Item("时间")) + "<br><b>[留言人]</b>" + Convert.ToString(dt_pl.Rows(i).Item("留言人"))
+                Tem_pl = Tem_pl + "<b>[内容]</b>" + System.Web.HttpUtility.HtmlEncode(dt_pl.Rows(i).Item("内容")) + "<br><b>[时间]</b>" + Convert.ToString(dt_pl.Rows(i).Item("时间")) + "<br><b>[留言人]</b>" + Convert.ToString(dt_pl.Rows(i).Item("留言人"))
                 Tem_pl = Tem_pl & "<br>"
                 Tem_pl = Tem_pl + "<a href=liuyan.aspx?id=" + Convert.ToString(dt_pl.Rows(i).Item("id")) + ">【↑删除】</a>"
                 Tem_pl = Tem_pl & "<hr  size=""1"" style=""border:1px #cccccc dotted;width:100%;""/>"
@@ -2008,7 +2008,7 @@ Public Class MIRIRIA_FUNCTION
         End If
         links = linkbind.Com_ExecuteTable(STR_CON_MAIN, Str)
         For i = 0 To links.Rows.Count - 1
-            Tema = Tema + "<li><a href=" + links.Rows(i).Item("地址") + " target=_blank>" + Left(Trim(links.Rows(i).Item("标题")), 8) + "</a>"
+            Tema = Tema + "<li><a href=" + System.Web.HttpUtility.HtmlEncode(System.Web.HttpUtility.UrlPathEncode(links.Rows(i).Item("地址"))) + " target=_blank>" + System.Web.HttpUtility.HtmlEncode(Left(Trim(links.Rows(i).Item("标题")), 8)) + "</a>"
             Tema = Tema + "</li>"
         Next
         Tema = Tema & "</ul>"
@@ -2030,8 +2030,8 @@ Public Class MIRIRIA_FUNCTION
         links = linkbind.Com_ExecuteTable(STR_CON_MAIN, Str)
         For i = 0 To links.Rows.Count - 1
             Tema = Tema + "[" + links.Rows(i).Item("学科") + "]"
-            Tema = Tema + "[" + links.Rows(i).Item("推荐人") + "]"
-            Tema = Tema + "推荐地址：<a href=" + links.Rows(i).Item("地址") + " target=_blank>" + Left(Trim(links.Rows(i).Item("标题")), 18) + "…</a>"
+            Tema = Tema + "[" + System.Web.HttpUtility.HtmlEncode(links.Rows(i).Item("推荐人")) + "]"
+            Tema = Tema + "推荐地址：<a href=" + System.Web.HttpUtility.HtmlEncode(System.Web.HttpUtility.UrlPathEncode(links.Rows(i).Item("地址"))) + " target=_blank>" + System.Web.HttpUtility.HtmlEncode(Left(Trim(links.Rows(i).Item("标题")), 18)) + "…</a>"
             Tema = Tema + "<br>"
         Next
         Link_bind_all = Tema
@@ -2050,8 +2050,8 @@ Public Class MIRIRIA_FUNCTION
         Str = Str & " order by id desc"
         links = linkbind.Com_ExecuteTable(STR_CON_MAIN, Str)
         For i = 0 To links.Rows.Count - 1
-            Tema = Tema + "[" + Trim(links.Rows(i).Item("推荐人")) + "]"
-            Tema = Tema + "<a href=" + links.Rows(i).Item("地址") + " target=_blank>" + Left(Trim(links.Rows(i).Item("标题")), 28) + "</a>"
+            Tema = Tema + "[" + System.Web.HttpUtility.HtmlEncode(Trim(links.Rows(i).Item("推荐人"))) + "]"
+            Tema = Tema + "<a href=" + System.Web.HttpUtility.HtmlEncode(System.Web.HttpUtility.UrlPathEncode(links.Rows(i).Item("地址"))) + " target=_blank>" + System.Web.HttpUtility.HtmlEncode(Left(Trim(links.Rows(i).Item("标题")), 28)) + "</a>"
             Tema = Tema + "<br>"
         Next
         Link_bind_ByXueKe = Tema
@@ -2096,20 +2096,20 @@ Public Class MIRIRIA_FUNCTION
         links = linkbind.Com_ExecuteTable(STR_CON_TEA & xingming & ".mdb", Str)
         If shuliang = 100 Then
             For i = 0 To links.Rows.Count - 1
-                Tema = Tema + "<a href=" + links.Rows(i).Item("地址") + "  target=_blank>" + Left(Trim(links.Rows(i).Item("标题")), 8) + "</a>"
+                Tema = Tema + "<a href=" + System.Web.HttpUtility.HtmlEncode(System.Web.HttpUtility.UrlPathEncode(links.Rows(i).Item("地址"))) + "  target=_blank>" + System.Web.HttpUtility.HtmlEncode(Left(Trim(links.Rows(i).Item("标题")), 8)) + "</a>"
                 Tema = Tema + "<br>"
             Next
         Else
             If links.Rows.Count > shuliang Then
                 For i = 0 To shuliang - 1
-                    Tema = Tema + "<a href=" + links.Rows(i).Item("地址") + " target=_blank>" + Left(Trim(links.Rows(i).Item("标题")), 8) + "</a>"
+                    Tema = Tema + "<a href=" + System.Web.HttpUtility.HtmlEncode(System.Web.HttpUtility.UrlPathEncode(links.Rows(i).Item("地址"))) + " target=_blank>" + System.Web.HttpUtility.HtmlEncode(Left(Trim(links.Rows(i).Item("标题")), 8)) + "</a>"
                     Tema = Tema + "<br>"
                 Next
                 Tema = Tema + "<br><span id=""l_link""  class=""ui-icon ui-icon-comment"" style=""float:Right;cursor:hand;cursor:pointer;"" title=""查看链接资源……""></span>"
 
             Else
                 For i = 0 To links.Rows.Count - 1
-                    Tema = Tema + "<a href=" + links.Rows(i).Item("地址") + "  target=_blank>" + Left(Trim(links.Rows(i).Item("标题")), 8) + "</a>"
+                    Tema = Tema + "<a href=" + System.Web.HttpUtility.HtmlEncode(System.Web.HttpUtility.UrlPathEncode(links.Rows(i).Item("地址"))) + "  target=_blank>" + System.Web.HttpUtility.HtmlEncode(Left(Trim(links.Rows(i).Item("标题")), 8)) + "</a>"
                     Tema = Tema + "<br>"
                 Next
                 Tema = Tema + "<br><span id=""l_link""  class=""ui-icon ui-icon-comment"" style=""float:Right;cursor:pointer"" title=""查看链接资源……""></span>"
@@ -2130,7 +2130,7 @@ Public Class MIRIRIA_FUNCTION
         links = linkbind.Com_ExecuteTable(STR_CON_TEA & xingming & ".mdb", Str)
 
         For i = 0 To links.Rows.Count - 1
-            Tema = Tema + "<a href=" + links.Rows(i).Item("地址") + " target=_blank>" + Trim(links.Rows(i).Item("标题")) + "</a>"
+            Tema = Tema + "<a href=" + System.Web.HttpUtility.HtmlEncode(System.Web.HttpUtility.UrlPathEncode(links.Rows(i).Item("地址"))) + " target=_blank>" + System.Web.HttpUtility.HtmlEncode(Trim(links.Rows(i).Item("标题"))) + "</a>"
             Tema = Tema & "<a href=addlink.aspx?id=" + Convert.ToString(links.Rows(i).Item("id")) + ">[删除]</a>"
             Tema = Tema + "<br>"
         Next

@@ -450,8 +450,8 @@ Public Class MIRIRIA_FUNCTION_ADMIN
         For i = 0 To tab.Rows.Count - 1
             strout += Convert.ToString(tab.Rows(i)("id")) + "、"
             strout += "[" + tab.Rows(i)("学科") + "]"
-            strout += "       [" + tab.Rows(i)("推荐人") + "]"
-            strout += "<a href=" + tab.Rows(i)("地址") + " target=_blank>" + "[点此浏览查看]" + Trim(tab.Rows(i)("标题")) + "</a>"
+            strout += "       [" + HttpUtility.HtmlEncode(tab.Rows(i)("推荐人")) + "]"
+            strout += "<a href=" + HttpUtility.HtmlEncode(HttpUtility.UrlPathEncode(tab.Rows(i)("地址"))) + " target=_blank>" + "[点此浏览查看]" + HttpUtility.HtmlEncode(Trim(tab.Rows(i)("标题"))) + "</a>"
             strout += "<a href=link.aspx?id=" + Convert.ToString(tab.Rows(i)("id")) + ">【点此删除】</a>"
             strout += "<br>"
         Next

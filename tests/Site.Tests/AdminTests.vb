@@ -266,6 +266,8 @@ Public Class AdminDataTests
         b.Post("Btn_del", "x")
         Assert.DoesNotContain(second, b.Html)
         Assert.DoesNotContain("【点此删除】", b.Get("admin/link.aspx"))
+        t.Post("T_title", first & "&1<2", "T_link", "http://a.example/?a=1&b=2", "ch_all", "on", "Btn_save", "x")
+        Assert.Contains("<a href=http://a.example/?a=1&amp;b=2 target=_blank>[点此浏览查看]" & first & "&amp;1&lt;2</a>", b.Get("admin/link.aspx"))
     End Sub
 End Class
 

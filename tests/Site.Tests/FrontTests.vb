@@ -267,6 +267,7 @@ Public Class FrontTests
         Assert.Matches("<h3>集体备课--\[共\d+条\]</h3>", b.Html)
         Assert.Contains(">" & groupTitle & "</a></span><span class=""rightbox_content_right"">[课件]", b.Html)
         Assert.DoesNotContain("页" & tag, b.Html)
+
     End Sub
 
     ' ---- a resource: open, edit, details, comments ----
@@ -346,6 +347,8 @@ Public Class FrontTests
         Assert.StartsWith("暂无！", v.Get("doc.aspx?type=2" & q))
         v.Get("pinglun_add_del.aspx?type=1010&name=" & Enc("张三") & "&ID=" & id & "&comment=" & Enc("条理清楚的课件"))
         Assert.Contains("条理清楚的课件<br><br>", v.Get("doc.aspx?type=2" & q))
+        v.Get("pinglun_add_del.aspx?type=1010&name=" & Enc("张三") & "&ID=" & id & "&comment=" & Enc("A&B 1<2 3>2"))
+        Assert.Contains("A&amp;B 1&lt;2 3&gt;2<br><br>", v.Get("doc.aspx?type=2" & q))
         Assert.StartsWith("暂无", v.Get("doc.aspx?type=1&zh=" & Enc("张三") & "&bh=0"))   ' unknown resource
     End Sub
 
@@ -453,6 +456,8 @@ Public Class FrontTests
         Assert.DoesNotContain(title, w.Html)
         w.Get("show_link_index.aspx")
         Assert.Contains("[语文][张三]推荐地址：<a href=http://example.org/" & title & " target=_blank>" & title & "…</a>", w.Html)
+        AddLink(z, title & "&1<2", "http://example.org/?a=1&b=" & title)
+        Assert.Contains("[张三]<a href=http://example.org/?a=1&amp;b=" & title & " target=_blank>" & title & "&amp;1&lt;2</a>", z.Get("show_link.aspx"))
     End Sub
 
     ' ---- browsing, search, print ----

@@ -238,6 +238,9 @@ Public Class TeacherTests
         t.Get("my/" & entry.Groups(1).Value)
         Assert.DoesNotContain(text, t.Html)
         Assert.Equal("0", Sql("王五", "select count(*) from liuyan where 内容='" & text & "'"))
+        visitor.Post("T_liu", text & " A&B 1<2", "btn_liu", "x")
+        Assert.Contains(text & " A&amp;B 1&lt;2<br><font", visitor.Html)
+        Assert.Contains("<b>[内容]</b>" & text & " A&amp;B 1&lt;2<br>", t.Get("my/liuyan.aspx"))
     End Sub
 
     <Fact>
