@@ -1173,7 +1173,7 @@ Public Class MIRIRIA_FUNCTION
     Public Function Res_bind(ByVal xueqi As Integer, ByVal zhouci As Integer, ByVal leibie As String, ByVal Tea_xingming As String) As DataTable
         Dim tea_res As New MIRIRIA_SQL
         Dim bianhao As String
-        Dim where_tj1 As String = ""
+        Dim where_tj1 As String = " 1=1" '学期为0时为全部学期
         Dim where_tj2 As String = ""
         Dim where_tj3 As String = ""
 
@@ -1207,7 +1207,7 @@ Public Class MIRIRIA_FUNCTION
     Public Function Res_bind_byShuLiang(ByVal shuliang As Integer, ByVal xueqi As Integer, ByVal zhouci As Integer, ByVal leibie As String, ByVal Tea_xingming As String) As DataTable
         Dim tea_res As New MIRIRIA_SQL
         Dim bianhao As String
-        Dim where_tj1 As String = ""
+        Dim where_tj1 As String = " 1=1" '学期为0时为全部学期
         Dim where_tj2 As String = ""
         Dim where_tj3 As String = ""
 
@@ -1243,7 +1243,7 @@ Public Class MIRIRIA_FUNCTION
     Public Function Res_bind_jiti(ByVal xueqi As Integer, ByVal zhouci As Integer, ByVal leibie As String, ByVal xueke As String, ByVal nianji As Integer) As DataTable
         Dim tea_res As New MIRIRIA_SQL
         Dim bianhao As String
-        Dim where_tj1 As String = ""
+        Dim where_tj1 As String = " 1=1" '学期为0时为全部学期
         Dim where_tj2 As String = ""
         Dim where_tj3 As String = ""
 
@@ -1281,7 +1281,7 @@ Public Class MIRIRIA_FUNCTION
     Public Function Res_bind_jiti_byShuliang(ByVal shuliang As Integer, ByVal xueqi As Integer, ByVal zhouci As Integer, ByVal leibie As String, ByVal xueke As String, ByVal nianji As Integer) As DataTable
         Dim tea_res As New MIRIRIA_SQL
         Dim bianhao As String
-        Dim where_tj1 As String = ""
+        Dim where_tj1 As String = " 1=1" '学期为0时为全部学期
         Dim where_tj2 As String = ""
         Dim where_tj3 As String = ""
 
@@ -1319,7 +1319,7 @@ Public Class MIRIRIA_FUNCTION
     '-------------------------------------------------top.aspx绑定全部
     Public Function Res_bind_top_All_byShuliang(ByVal shuliang As Integer, ByVal xueqi As Integer, ByVal zhouci As Integer, ByVal leibie As String, ByVal xueke As String, ByVal nianji As Integer) As DataTable
         Dim tea_res As New MIRIRIA_SQL
-        Dim where_tj1 As String = ""
+        Dim where_tj1 As String = " 1=1" '学期为0时为全部学期
         Dim where_tj2 As String = ""
         Dim where_tj3 As String = ""
 

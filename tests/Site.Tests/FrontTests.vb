@@ -268,6 +268,10 @@ Public Class FrontTests
         Assert.Contains(">" & groupTitle & "</a></span><span class=""rightbox_content_right"">[课件]", b.Html)
         Assert.DoesNotContain("页" & tag, b.Html)
 
+        b.Get("tea_content.aspx?xueqi=0&zhouci=0&jiti=0&tea=" & Enc("王五") & "&xueke=" & Enc("数学") & "&leibie=" & Enc("课件"))   ' term 0: all terms
+        Assert.Contains(">页" & tag & "-1</a>", b.Html)
+        b.Get("tea_content.aspx?xueqi=0&zhouci=0&jiti=1&tea=" & Enc("王五") & "&xueke=" & Enc("数学") & "&leibie=" & Enc("全部") & "&nianji=1")
+        Assert.Contains(">" & groupTitle & "</a>", b.Html)
     End Sub
 
     ' ---- a resource: open, edit, details, comments ----
