@@ -22,14 +22,14 @@ Public Class MIRIRIA_FUNCTION
 
             Dim xlst As Xml.XmlNodeList
             Dim xn As Xml.XmlElement
-            xlst = xdc.DocumentElement.ChildNodes
+            xlst = xdc.DocumentElement.SelectNodes("*")
 
 
             For Each xn In xlst
                 If xn.Name.ToLower = "appsettings" Then
                     Dim xmlsetlst As Xml.XmlNodeList
                     Dim setn As Xml.XmlElement
-                    xmlsetlst = xn.ChildNodes
+                    xmlsetlst = xn.SelectNodes("add")
                     If xmlsetlst.Count > 0 Then
                         For Each setn In xmlsetlst
                             If setn.Attributes("key").InnerXml = ming Then

@@ -143,10 +143,15 @@ Partial Public Class admin_muban
                 dc = ds.Tables(0).Columns(i)
                 dc.Caption = (dc.Caption + "√")
             End If
+            If ds.Tables(0).Columns(i).Caption = "编号" Then
+                j = j + 1
+                dc = ds.Tables(0).Columns(i)
+                dc.Caption = (dc.Caption + "√")
+            End If
             message.Text = (message.Text + ("<br>" + ds.Tables(0).Columns(i).Caption))
         Next
-        ' The custom sheet needs three matched headers.
-        If j < 3 Then
+        ' The custom sheet needs four matched headers: 编号 too, which its import sorts by.
+        If j < 4 Then
             message.Text = (message.Text + "<br>【错误提示：不符合字段数目要求！】")
         Else
             message.Text = (message.Text + "<br>【正确提示：验证通过！】")
@@ -159,8 +164,8 @@ Partial Public Class admin_muban
         Dim da As OleDbDataAdapter
         ds = New DataSet()
         Dim mycon As New OleDbConnection("Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & Server.MapPath("..\upload\muban\muban.xls") & ";Extended Properties=""Excel 8.0;""")
-        ' This query also sorts by 编号, so sheet2 needs a 编号 header even though its check only
-        ' looks for 类别, 名称 and 主题.
+        ' This query also sorts by 编号, so sheet2 needs a 编号 header; its check looks for it
+        ' beside 类别, 名称 and 主题.
         Dim myexcelcmd As New OleDbCommand("SELECT * FROM [sheet2$] order by 编号", mycon)
         da = New OleDbDataAdapter(myexcelcmd)
         Try

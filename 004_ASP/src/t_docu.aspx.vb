@@ -217,6 +217,7 @@ Public Class admin_t_docu
 
         tb = e.Item.Cells(7).Controls(0)
         level = tb.Text.Trim
+        If Not IsNumeric(grade) Or Not IsNumeric(level) Then message.Text = "错误提示：年级和级别请填数字！" : Exit Sub
 
         '更新到数据库
         Dim lesson_up As New MIRIRIA_FUNCTION_ADMIN

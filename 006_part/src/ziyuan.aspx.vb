@@ -3,13 +3,13 @@ Imports System.Web.UI.WebControls
 Partial Public Class admin_ziyuan
     Inherits System.Web.UI.Page
     ''' <summary>
-    ''' The number is converted from text to Integer implicitly, so non-numeric input throws. A
-    ''' checked flag is stored as -1 (VB True), unchecked as 0.
+    ''' The number is converted from text to Integer implicitly, once the check has refused empty or
+    ''' non-numeric input. A checked flag is stored as -1 (VB True), unchecked as 0.
     ''' </summary>
     Protected Sub Btn_add_Click(ByVal sender As Object, ByVal e As EventArgs) Handles Btn_add.Click
         '检测提交
-        If t_bianhao.Text.Trim.Length < 1 Or t_mingcheng.Text.Trim.Length < 1 Then
-            ' An empty number or name stops here, before the conversion and the insert.
+        If t_bianhao.Text.Trim.Length < 1 Or t_mingcheng.Text.Trim.Length < 1 Or Not IsNumeric(t_bianhao.Text.Trim) Then
+            ' An empty number or name, or a number that is not numeric, stops here, before the conversion and the insert.
             message.Text = "错误提示：请填写完整！" : Exit Sub
         End If
         '定义

@@ -49,14 +49,14 @@ Public Class admin_xueqi_2
             Dim root As String = Server.MapPath("../web.config")
             Dim xml As New XmlDocument
             xml.Load(root)
-            Dim xnl As XmlNodeList = xml.DocumentElement.ChildNodes()
+            Dim xnl As XmlNodeList = xml.DocumentElement.SelectNodes("*")
             For Each node In xnl
                 If node.Name.ToLower = "appsettings" Then
                     Dim xnl2 As XmlNodeList
-                    xnl2 = node.ChildNodes
+                    xnl2 = node.SelectNodes("add")
                     If xnl2.Count > 0 Then
-                        ' A comment or other non-element child fails the XmlElement cast. The
-                        ' exception then skips Save and returns the error text.
+                        ' Only the add entries are read; comments and other nodes are passed over.
+                        ' An add without a key attribute throws, which skips Save and returns the error text.
                         For Each node2 As XmlElement In xnl2
                             ' The key match is case-sensitive. An absent key changes no value, but
                             ' the file is still written.
@@ -82,11 +82,11 @@ Public Class admin_xueqi_2
             Dim xml As New XmlDocument
             xml.Load(root)
             Dim xt As String = ""
-            Dim xnl As XmlNodeList = xml.DocumentElement.ChildNodes()
+            Dim xnl As XmlNodeList = xml.DocumentElement.SelectNodes("*")
             For Each nde In xnl
                 If nde.Name.ToLower = "appsettings" Then
                     Dim xnl2 As XmlNodeList
-                    xnl2 = nde.ChildNodes
+                    xnl2 = nde.SelectNodes("add")
                     If xnl2.Count > 0 Then
                         For Each nde2 As XmlElement In xnl2
                             If nde2.Attributes("key").InnerXml = ming Then

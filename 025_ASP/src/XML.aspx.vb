@@ -61,10 +61,10 @@ Public Class XML_page
         strDirPath = Server.MapPath("web.config")
         xmlDoc = New XmlDocument
         xmlDoc.Load(strDirPath)
-        xNameList = xmlDoc.DocumentElement.ChildNodes
+        xNameList = xmlDoc.DocumentElement.SelectNodes("*")
         For Each xelement In xNameList
             If xelement.Name.ToLower = "appsettings" Then
-                xNodeChildList = xelement.ChildNodes
+                xNodeChildList = xelement.SelectNodes("add")
                 If (xNodeChildList.Count > 0) Then
                     For Each xelem In xNodeChildList
                         If xelem.Attributes("key").InnerXml.ToLower = xiangmu.Text.Trim.ToLower Then

@@ -49,10 +49,10 @@ Public Class admin_mima
             Dim doc1 As Xml.XmlDocument = New Xml.XmlDocument()
             doc1.XmlResolver = Nothing
             doc1.Load(fp)
-            Dim nl As Xml.XmlNodeList = doc1.DocumentElement.ChildNodes
+            Dim nl As Xml.XmlNodeList = doc1.DocumentElement.SelectNodes("*")
             For Each nd As Xml.XmlElement In nl
                 If (nd.Name.ToLower = "appsettings") Then
-                    Dim nf As Xml.XmlNodeList = nd.ChildNodes
+                    Dim nf As Xml.XmlNodeList = nd.SelectNodes("add")
                     If (nf.Count > 0) Then
                         For Each f As Xml.XmlElement In nf
                             If (f.Attributes("key").InnerXml = ming) Then
@@ -76,10 +76,10 @@ Public Class admin_mima
             doc1.XmlResolver = Nothing
             doc1.Load(fp)
             Dim v As String = ""
-            Dim nl As Xml.XmlNodeList = doc1.DocumentElement.ChildNodes
+            Dim nl As Xml.XmlNodeList = doc1.DocumentElement.SelectNodes("*")
             For Each nd As Xml.XmlElement In nl
                 If (nd.Name.ToLower = "appsettings") Then
-                    Dim nf As Xml.XmlNodeList = nd.ChildNodes
+                    Dim nf As Xml.XmlNodeList = nd.SelectNodes("add")
                     If (nf.Count > 0) Then
                         For Each f As Xml.XmlElement In nf
                             If (f.Attributes("key").InnerXml = ming) Then

@@ -44,13 +44,13 @@ Public Class admin_xueqi
     End Property
 
     Protected Sub Btn_add_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Btn_add.Click
-        If t_xueqi.Text.Trim.Length < 1 Or t_mingcheng.Text.Trim.Length < 1 Or t_zhoushu.Text.Trim.Length < 1 Then
+        If t_xueqi.Text.Trim.Length < 1 Or t_mingcheng.Text.Trim.Length < 1 Or t_zhoushu.Text.Trim.Length < 1 Or Not IsNumeric(t_xueqi.Text.Trim) Or Not IsNumeric(t_zhoushu.Text.Trim) Then
             message.Text = "错误提示：请填写学期、说明和周次！"
             Exit Sub
         End If
 
-        ' Implicit String-to-Integer conversion: non-numeric text throws here instead of showing a
-        ' message, because the check above only tests for empty fields.
+        ' Implicit String-to-Integer conversion: the check above has sent back empty and
+        ' non-numeric fields with its message.
         Dim xueqi_str As Integer = t_xueqi.Text.Trim
         Dim key_str As String = t_mingcheng.Text.Trim
         Dim zhoushu_str As Integer = t_zhoushu.Text.Trim
@@ -126,7 +126,7 @@ Public Class admin_xueqi
     ''' </summary>
     Protected Sub Btn_shengcheng_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Btn_shengcheng.Click
         Dim x As New MIRIRIA_FUNCTION_ADMIN
-        If t_xueqi.Text.Trim.Length < 1 Or t_mingcheng.Text.Trim.Length < 1 Or t_zhoushu.Text.Trim.Length < 1 Then
+        If t_xueqi.Text.Trim.Length < 1 Or t_mingcheng.Text.Trim.Length < 1 Or t_zhoushu.Text.Trim.Length < 1 Or Not IsNumeric(t_xueqi.Text.Trim) Or Not IsNumeric(t_zhoushu.Text.Trim) Then
             message.Text = "错误提示：请填写学期、说明和周次！"
             Exit Sub
         End If
@@ -150,7 +150,7 @@ Public Class admin_xueqi
     ''' </summary>
     Protected Sub Btn_yanzhengcunzai_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Btn_yanzhengcunzai.Click
         Dim x As New MIRIRIA_FUNCTION_ADMIN
-        If t_xueqi.Text.Trim.Length < 1 Or t_mingcheng.Text.Trim.Length < 1 Or t_zhoushu.Text.Trim.Length < 1 Then
+        If t_xueqi.Text.Trim.Length < 1 Or t_mingcheng.Text.Trim.Length < 1 Or t_zhoushu.Text.Trim.Length < 1 Or Not IsNumeric(t_xueqi.Text.Trim) Or Not IsNumeric(t_zhoushu.Text.Trim) Then
             message.Text = "错误提示：请填写学期、说明和周次！"
             Exit Sub
         End If
@@ -165,7 +165,7 @@ Public Class admin_xueqi
         Dim x As New MIRIRIA_FUNCTION_ADMIN
         ' Deleting statistics tables needs only the term and week count, so the description field
         ' may stay empty.
-        If t_xueqi.Text.Trim.Length < 1 Or t_zhoushu.Text.Trim.Length < 1 Then
+        If t_xueqi.Text.Trim.Length < 1 Or t_zhoushu.Text.Trim.Length < 1 Or Not IsNumeric(t_xueqi.Text.Trim) Or Not IsNumeric(t_zhoushu.Text.Trim) Then
             message.Text = "提示：请填写学期和周次！"
             Exit Sub
         End If
@@ -191,7 +191,7 @@ Public Class admin_xueqi
     Protected Sub Btn_Delete_top_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Btn_Delete_top.Click
         Dim x As New MIRIRIA_FUNCTION_ADMIN
         ' Only the term is required to clear its temporary ranking data.
-        If t_xueqi.Text.Trim.Length < 1 Then
+        If t_xueqi.Text.Trim.Length < 1 Or Not IsNumeric(t_xueqi.Text.Trim) Then
             message.Text = "提示：请填写学期！"
             Exit Sub
         End If
@@ -206,7 +206,7 @@ Public Class admin_xueqi
         Dim x As New MIRIRIA_FUNCTION_ADMIN
         ' All three fields must be filled, as when adding a term, though only the term is passed
         ' on.
-        If t_xueqi.Text.Trim.Length < 1 Or t_mingcheng.Text.Trim.Length < 1 Or t_zhoushu.Text.Trim.Length < 1 Then
+        If t_xueqi.Text.Trim.Length < 1 Or t_mingcheng.Text.Trim.Length < 1 Or t_zhoushu.Text.Trim.Length < 1 Or Not IsNumeric(t_xueqi.Text.Trim) Or Not IsNumeric(t_zhoushu.Text.Trim) Then
             message.Text = "错误提示：请填写学期、说明和周次！"
             Exit Sub
         End If

@@ -58,10 +58,10 @@ Public Class admin_index_muban
 
     Protected Sub btn_zidingyi_save_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btn_zidingyi_save.Click
         '更换首页背景图片
-        save("Css_my", drop_neirong.SelectedValue)
-        save("Css_width", radio_fenbianlv.SelectedValue)
-        save("Css_js", drop_biankuang.SelectedValue)
         Try
+            save("Css_my", drop_neirong.SelectedValue)
+            save("Css_width", radio_fenbianlv.SelectedValue)
+            save("Css_js", drop_biankuang.SelectedValue)
             Dim srcDir As String = System.IO.Path.GetFullPath(Server.MapPath("../images/index/src/"))
             If Not srcDir.EndsWith(System.IO.Path.DirectorySeparatorChar.ToString()) Then
                 srcDir = srcDir + System.IO.Path.DirectorySeparatorChar
@@ -87,11 +87,11 @@ Public Class admin_index_muban
             path = Server.MapPath("../web.config")
             Dim oDoc As New System.Xml.XmlDocument()
             oDoc.Load(path)
-            Dim nodeList As Xml.XmlNodeList = oDoc.DocumentElement.ChildNodes
+            Dim nodeList As Xml.XmlNodeList = oDoc.DocumentElement.SelectNodes("*")
             Dim node As System.Xml.XmlElement
             For Each node In nodeList
                 If node.Name.ToLower = "appsettings" Then
-                    Dim selectedNodes As Xml.XmlNodeList = node.ChildNodes
+                    Dim selectedNodes As Xml.XmlNodeList = node.SelectNodes("add")
                     If selectedNodes.Count > 0 Then
                         Dim n As System.Xml.XmlElement
                         For Each n In selectedNodes
@@ -107,7 +107,8 @@ Public Class admin_index_muban
             na = "提示：修改完成！"
             Return na
         Catch ex As Exception
-            Return "提示：修改错误！"
+            ' The caller shows the error instead of its success message.
+            Throw
         End Try
 
     End Function

@@ -40,14 +40,14 @@ Partial Public Class admin_school
             Dim doc As XmlDocument = New XmlDocument()
             doc.Load(xx)
             Dim linode As XmlElement
-            Dim list As XmlNodeList = doc.DocumentElement.ChildNodes
+            Dim list As XmlNodeList = doc.DocumentElement.SelectNodes("*")
             For Each linode In list
                 If linode.Name.ToLower = "appsettings" Then
-                    Dim nodes As XmlNodeList = linode.ChildNodes
+                    Dim nodes As XmlNodeList = linode.SelectNodes("add")
                     If nodes.Count > 0 Then
                         For Each xinode As XmlElement In nodes
-                            ' Every child of appSettings must be an element with key and value
-                            ' attributes. Anything else throws, and the catch reports failure.
+                            ' Only the add entries are read; each must have key and value
+                            ' attributes, else this throws and the catch reports failure.
                             If xinode.Attributes("key").InnerXml = ming Then
                                 xinode.Attributes("value").Value = zhi
                                 ' Only the first matching key changes. If no key matches, the file
@@ -74,10 +74,10 @@ Partial Public Class admin_school
             doc.Load(xx)
             Dim linode As XmlElement
             Dim sb As String = ""
-            Dim list As XmlNodeList = doc.DocumentElement.ChildNodes
+            Dim list As XmlNodeList = doc.DocumentElement.SelectNodes("*")
             For Each linode In list
                 If linode.Name.ToLower = "appsettings" Then
-                    Dim nodes As XmlNodeList = linode.ChildNodes
+                    Dim nodes As XmlNodeList = linode.SelectNodes("add")
                     If nodes.Count > 0 Then
                         For Each xinode As XmlElement In nodes
                             If xinode.Attributes("key").InnerXml = ming Then

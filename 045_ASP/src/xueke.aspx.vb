@@ -4,14 +4,13 @@ Public Class admin_xueke
     Inherits System.Web.UI.Page
 
     Protected Sub Btn_add_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Btn_add.Click
-        ' Whitespace-only input counts as empty.
-        If (t_bianhao.Text.Trim.Length < 1) Or (t_mingcheng.Text.Trim.Length < 1) Then
+        ' Whitespace-only input counts as empty; a number that is not numeric gets the same message.
+        If (t_bianhao.Text.Trim.Length < 1) Or (t_mingcheng.Text.Trim.Length < 1) Or Not IsNumeric(t_bianhao.Text.Trim) Then
             message.Text = "错误提示：请填写完整！"
             Exit Sub
         End If
 
-        ' The text is converted to Integer implicitly, so non-numeric input throws here rather
-        ' than showing a message.
+        ' The text is converted to Integer implicitly; the check above has refused non-numeric input.
         Dim bianhao As Integer = t_bianhao.Text.Trim
         Dim mingcheng As String = t_mingcheng.Text.Trim
 

@@ -78,11 +78,11 @@ Public Class admin_sys
             Dim xn As System.Xml.XmlNode
             Dim x0 As System.Xml.XmlElement
             Dim x1 As System.Xml.XmlNodeList
-            x1 = xmldoc.DocumentElement.ChildNodes
+            x1 = xmldoc.DocumentElement.SelectNodes("*")
             For Each xn In x1
                 x0 = xn
                 If x0.Name.ToLower = "appsettings" Then
-                    Dim M_node As XmlNodeList = x0.ChildNodes
+                    Dim M_node As XmlNodeList = x0.SelectNodes("add")
                     If M_node.Count > 0 Then
                         For Each x In M_node
                             Dim x1x As XmlElement
@@ -101,7 +101,8 @@ Public Class admin_sys
             xmldoc.Save(webconfigurl)
             Return "提示：修改完成！"
         Catch ex As Exception
-            Return "提示：修改错误！"
+            ' The caller reports the failure and stops saving.
+            Throw
         End Try
     End Function
 #End Region
@@ -120,11 +121,11 @@ Public Class admin_sys
             Dim x1 As System.Xml.XmlNodeList
             ' Stays empty when no entry has the key, so the box shows blank.
             Dim value As String = ""
-            x1 = xmldoc.DocumentElement.ChildNodes
+            x1 = xmldoc.DocumentElement.SelectNodes("*")
             For Each xn In x1
                 x0 = xn
                 If x0.Name.ToLower = "appsettings" Then
-                    Dim M_node As XmlNodeList = x0.ChildNodes
+                    Dim M_node As XmlNodeList = x0.SelectNodes("add")
                     If M_node.Count > 0 Then
                         For Each x In M_node
                             Dim x1x As XmlElement

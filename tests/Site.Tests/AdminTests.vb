@@ -154,6 +154,10 @@ Public Class AdminDataTests
         Assert.Equal("提示：请填写学期和周次！", Span(b, "message"))
         b.Post("t_xueqi", "", "t_mingcheng", "", "t_zhoushu", "", "Btn_Delete_top", "x")
         Assert.Equal("提示：请填写学期！", Span(b, "message"))
+        b.Post("t_xueqi", "1", "t_mingcheng", "第一学期", "t_zhoushu", "二十", "Btn_add", "x")
+        Assert.Equal("错误提示：请填写学期、说明和周次！", Span(b, "message"))
+        b.Post("t_xueqi", "一", "t_mingcheng", "", "t_zhoushu", "", "Btn_Delete_top", "x")
+        Assert.Equal("提示：请填写学期！", Span(b, "message"))
     End Sub
 
     <Fact>
@@ -198,6 +202,8 @@ Public Class AdminDataTests
         b.Get("admin/xueke.aspx")
         b.Post("t_bianhao", "9", "t_mingcheng", "", "Btn_add", "添加")
         Assert.Equal("错误提示：请填写完整！", Span(b, "message"))
+        b.Post("t_bianhao", "九", "t_mingcheng", name, "Btn_add", "添加")
+        Assert.Equal("错误提示：请填写完整！", Span(b, "message"))
         b.Post("t_bianhao", "9", "t_mingcheng", name, "Btn_add", "添加")
         Assert.StartsWith("提示：影响数据行数1创建学科资源表成功！", Span(b, "message"))
         Assert.Equal({"9", name}, Cells(Row(b, name)).Skip(2).Take(2))
@@ -216,6 +222,8 @@ Public Class AdminDataTests
         Dim name = Unique("测试栏目"), renamed = Unique("改名栏目")
         b.Get("admin/ziyuan.aspx")
         b.Post("t_bianhao", "", "t_mingcheng", name, "Btn_add", "添加")
+        Assert.Equal("错误提示：请填写完整！", Span(b, "message"))
+        b.Post("t_bianhao", "九", "t_mingcheng", name, "Btn_add", "添加")
         Assert.Equal("错误提示：请填写完整！", Span(b, "message"))
         b.Post("t_bianhao", "9", "t_mingcheng", name, "ch_zhangjie", "on", "Btn_add", "添加")
         Assert.Equal("提示：影响数据行数1", Span(b, "message"))
@@ -291,7 +299,7 @@ Public Class AdminSettingsTests
         b.Post("Btn_yanzheng", "x")
         Assert.Equal("数据列提示<br>颜色√<br>编号√<br>名称√<br>主题√<br>【正确提示：验证通过！】", Span(b, "message"))
         b.Post("btn_yanzheng_zidingyi", "x")
-        Assert.Equal("数据列提示<br>类别√<br>名称√<br>主题√<br>编号<br>【正确提示：验证通过！】", Span(b, "message"))
+        Assert.Equal("数据列提示<br>类别√<br>名称√<br>主题√<br>编号√<br>【正确提示：验证通过！】", Span(b, "message"))
         b.Post("Btn_clear_info", "x")
         b.Post("btn_clear_info_zidingyi", "x")
         Try

@@ -31,6 +31,13 @@ Public Module SiteData
     Public Sub Ready()
         SyncLock DataDir
             If isReady Then Return
+            ' Settings files carry ordinary comments; the pages that rewrite web.config pass over them.
+            Dim config = IO.Path.Combine(SiteDir(), "web.config")
+            Dim text = IO.File.ReadAllText(config)
+            If Not text.Contains("<!-- the site's settings -->") Then
+                IO.File.WriteAllText(config, text.Replace("<configuration>", "<configuration>" & vbLf & "  <!-- the site's settings -->").
+                    Replace("<appSettings>", "<appSettings>" & vbLf & "    <!-- read and rewritten by the admin pages -->"))
+            End If
             Dim b = Admin()
             b.Get("admin/ziyuan.aspx")
             b.Post("t_bianhao", "1", "t_mingcheng", "教案", "Btn_add", "添加")
