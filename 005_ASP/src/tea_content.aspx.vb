@@ -60,8 +60,8 @@ Public Class tea_content
         ' and link ids neirongN follow the 'neirong' prefix passed to setTab.
         L_content.Text += "<div id=con_neirong_" & j_page.ToString & ">"
         If jiti = 1 Then
-            ' Example: 25 rows at 10 per page gives Int(2.5 + 0.9) = 3.
-            totalpage = Int(dt.Rows.Count / rowscount + 0.9)
+            ' Example: 25 rows at 10 per page gives Ceiling(2.5) = 3.
+            totalpage = Math.Ceiling(dt.Rows.Count / rowscount)
             ' Link 1 is always written, even when no rows come back.
             tab1 = "<a href=" & Chr(34) + "javascript:void(0)" & Chr(34) & " onClick=" & Chr(34) & "setTab('neirong'," & j_page.ToString & "," & totalpage.ToString & ")" & Chr(34) & " id=" & Chr(34) & "neirong" & j_page.ToString & Chr(34) & ">" & j_page.ToString & "</a>"
             For i_page = 0 To dt.Rows.Count - 1
@@ -102,7 +102,7 @@ Public Class tea_content
             Next
         Else
 
-            totalpage = Int(dt.Rows.Count / rowscount + 0.9)
+            totalpage = Math.Ceiling(dt.Rows.Count / rowscount)
             tab1 = "<a href=" & Chr(34) + "javascript:void(0)" & Chr(34) & " onClick=" & Chr(34) & "setTab('neirong'," & j_page.ToString & "," & totalpage.ToString & ")" & Chr(34) & " id=" & Chr(34) & "neirong" & j_page.ToString & Chr(34) & ">" & j_page.ToString & "</a>"
             For i_page = 0 To dt.Rows.Count - 1
                 content = "<span class=" + Chr(34) + "rightbox_content_left" + Chr(34) + ">"

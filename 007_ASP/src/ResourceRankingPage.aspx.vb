@@ -299,10 +299,10 @@ Public Class ResourceRankingPage
         For star = 0 To ((maxH \ 2) - 1) Step 1
 
             leftS += "<li><span title=" + temprestu.Rows(star)("推荐").ToString + " style=""width:" & (100 - (star * 5)).ToString & "px;""></span>" & (star + 1).ToString
-            leftS += "[" + temprestu.Rows(star)("学科") + "]"
-            leftS += "[" + temprestu.Rows(star)("类别") + "]"
-            leftS += "[" + temprestu.Rows(star)("姓名") + "]"
-            leftS += "<a href=show.aspx?tea=" + temprestu.Rows(star)("姓名") + " target=""_blank"">" + Left(temprestu.Rows(star)("标题"), 10)
+            leftS += "[" + System.Web.HttpUtility.HtmlEncode(temprestu.Rows(star)("学科")) + "]"
+            leftS += "[" + System.Web.HttpUtility.HtmlEncode(temprestu.Rows(star)("类别")) + "]"
+            leftS += "[" + System.Web.HttpUtility.HtmlEncode(temprestu.Rows(star)("姓名")) + "]"
+            leftS += "<a href=show.aspx?tea=" + temprestu.Rows(star)("姓名") + " target=""_blank"">" + System.Web.HttpUtility.HtmlEncode(Left(temprestu.Rows(star)("标题"), 10))
             leftS += "</a></li>"
 
         Next
@@ -311,10 +311,10 @@ Public Class ResourceRankingPage
         For star = (maxH \ 2) To maxH - 1 Step 1
 
             rightS += "<li><span title=" + temprestu.Rows(star)("推荐").ToString + " style=""width:" & (100 - (star * 5)).ToString & "px;""></span>" & (star + 1).ToString
-            rightS += "[" + temprestu.Rows(star)("学科") + "]"
-            rightS += "[" + temprestu.Rows(star)("类别") + "]"
-            rightS += "[" + temprestu.Rows(star)("姓名") + "]"
-            rightS += "<a href=show.aspx?tea=" + temprestu.Rows(star)("姓名") + " target=""_blank"">" + Left(temprestu.Rows(star)("标题"), 10)
+            rightS += "[" + System.Web.HttpUtility.HtmlEncode(temprestu.Rows(star)("学科")) + "]"
+            rightS += "[" + System.Web.HttpUtility.HtmlEncode(temprestu.Rows(star)("类别")) + "]"
+            rightS += "[" + System.Web.HttpUtility.HtmlEncode(temprestu.Rows(star)("姓名")) + "]"
+            rightS += "<a href=show.aspx?tea=" + temprestu.Rows(star)("姓名") + " target=""_blank"">" + System.Web.HttpUtility.HtmlEncode(Left(temprestu.Rows(star)("标题"), 10))
             rightS += "</a></li>"
 
         Next

@@ -56,17 +56,17 @@ Partial Public Class doc
         Else
             Response.Write("<h3>文档信息</h3>")
             Response.Write("<div class=""mycon"">")
-            Response.Write("<div class=""myConlist"">标题：" & Left(table.Rows(0).Item("标题").trim, 15) & "</div>")
-            Response.Write("<div class=""myConlist"">学科：" & Left(table.Rows(0).Item("学科").trim, 15) & "</div>")
-            Response.Write("<div class=""myConlist"">类别：" & Left(table.Rows(0).Item("类别").trim, 15) & "</div>")
+            Response.Write("<div class=""myConlist"">标题：" & HttpUtility.HtmlEncode(Left(table.Rows(0).Item("标题").trim, 15)) & "</div>")
+            Response.Write("<div class=""myConlist"">学科：" & HttpUtility.HtmlEncode(Left(table.Rows(0).Item("学科").trim, 15)) & "</div>")
+            Response.Write("<div class=""myConlist"">类别：" & HttpUtility.HtmlEncode(Left(table.Rows(0).Item("类别").trim, 15)) & "</div>")
             If table.Rows(0).Item("集体") = 0 Then
                 Response.Write("<div class=""myConlist"">主备课：否</div>")
             Else
                 Response.Write("<div class=""myConlist"">主备课：是</div>")
             End If
-            Response.Write("<div class=""myConlist"">版本：" & Left(table.Rows(0).Item("版本").trim, 15) & "</div>")
-            Response.Write("<div class=""myConlist"">册号：" & Left(table.Rows(0).Item("册号").trim, 15) & "</div>")
-            Response.Write("<div class=""myConlist"">章节：" & Left(table.Rows(0).Item("章节").trim, 15) & "</div>")
+            Response.Write("<div class=""myConlist"">版本：" & HttpUtility.HtmlEncode(Left(table.Rows(0).Item("版本").trim, 15)) & "</div>")
+            Response.Write("<div class=""myConlist"">册号：" & HttpUtility.HtmlEncode(Left(table.Rows(0).Item("册号").trim, 15)) & "</div>")
+            Response.Write("<div class=""myConlist"">章节：" & HttpUtility.HtmlEncode(Left(table.Rows(0).Item("章节").trim, 15)) & "</div>")
             Response.Write("<div class=""myConlist"">时间：" & table.Rows(0).Item("时间").ToString & "</div>")
             Response.Write("<div class=""myConlist"">修改次数：" & table.Rows(0).Item("修改次数").ToString & "</div>")
             Response.Write("</div>")

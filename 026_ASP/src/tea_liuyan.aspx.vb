@@ -37,7 +37,12 @@ Public Class tea_liuyan
         Dim mylink As New MIRIRIA_FUNCTION
         Dim tea As String = Request.QueryString.Item("tea")
         ids = Request.QueryString.Item("id")
-        message.Text = mylink.LiuYan_del(tea, ids)
+        '只删本人的留言：留言板给本人列出删除链接的那一条
+        If InStr(mylink.LiuYan_bind(tea, System.Web.HttpUtility.UrlDecode(Request.Cookies("mycount").Item("xingming"))), "&id=" & ids.ToString & ">") = 0 Then
+            message.Text = "<font color=red>提示：影响数据行数0</font>"
+        Else
+            message.Text = mylink.LiuYan_del(tea, ids)
+        End If
         mylink = Nothing
     End Sub
 
@@ -84,7 +89,7 @@ Public Class tea_liuyan
         Else
             ifdenglu()
         End If
-        If (Request.QueryString.Item("id") <> "") Then
+        If (Request.QueryString.Item("id") <> "") And Not Page.IsPostBack Then
             del()
             bind()
         Else

@@ -49,7 +49,12 @@ Partial Public Class pinglun_add
         Dim bianhao As Integer
         xingming = System.Web.HttpUtility.UrlDecode(Request.Cookies("mycount")("xingming"))
         bianhao = Request.Cookies("mycount")("bianhao")
-        myresult = myfun.PingLun_del(zuozhe, id, resid, bianhao, xueqi, zhouci)
+        '只删本人的评论：此资源的评论中给本人列出删除链接的那一条
+        If InStr(myfun.PingLun_bind(resid, zuozhe, xingming), "," & id.ToString & "," & resid & ",1101)") = 0 Then
+            myresult = "<font color=red>提示：删除错误！</font>"
+        Else
+            myresult = myfun.PingLun_del(zuozhe, id, resid, bianhao, xueqi, zhouci)
+        End If
         If myresult = "<font color=blue>提示：删除成功！</font><font color=blue>提示：影响数据行数1</font>" Then
             myresult = "OK"
         End If

@@ -44,6 +44,7 @@ Partial Class savemyres
 
             strTeacher_XingMing = arr(3)
             strTeacher_XingMing1 = System.Web.HttpUtility.UrlDecode(arr(4))
+            If Array.IndexOf(New String() {".doc", ".ppt", ".rar", ".zip", ".txt"}, System.IO.Path.GetExtension(strTeacher_XingMing1).ToLower) < 0 Then Throw New ArgumentException("文件格式无效")
             arr4 = arr(5)
             arr6 = arr(6)
 
@@ -91,7 +92,7 @@ Partial Class savemyres
 
             requestfile.SaveAs(serverDIR)
 
-            Call Response.Write("成功保存文件[" & strTeacher_XingMing & "]！" & strSingle_Alls)
+            Call Response.Write("成功保存文件[" & System.Web.HttpUtility.HtmlEncode(strTeacher_XingMing) & "]！" & strSingle_Alls)
 
         Catch ex As Exception
             Call Response.Write("错误：无法保存文件" & ex.Message)

@@ -110,11 +110,14 @@ Public Class show_myres
             nowwork = NowUser & "老师正在编辑修改集体备课：==" & kechengleibie & "资源==《" & t_title & "》"
         Else
 
-            If NowUser <> tea Then
+            '编辑只限本人的资源：登录老师自己的库中有此编号、此地址的资源
+            Dim t_mine As DataTable = Nothing
+            If NowUser = tea Then t_mine = New MIRIRIA_FUNCTION().Res_bindByid_quanxinxi(t_resid, NowUser)
+            If NowUser <> tea OrElse t_mine.Rows.Count = 0 OrElse Trim(t_mine.Rows(0).Item("下载地址")) <> Trim(t_filename_save_old) Then
                 t_file_url = "ADD"
 
                 ''集体备课
-                t_file_name = Now.Year.ToString & Now.Month.ToString & Now.Day.ToString & Now.Hour.ToString & Now.Minute.ToString & Now.Second.ToString & Now.Millisecond.ToString
+                t_file_name = Now.ToString("yyyyMMddHHmmssfff")
                 t_resid = t_file_name  '获取到ID
                 t_file_name = t_file_name & "." & t_kuozhan
                 t_file_New = Now.Year.ToString & "/" & Now.Month.ToString & "/"

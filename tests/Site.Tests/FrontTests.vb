@@ -211,6 +211,17 @@ Public Class FrontTests
         Assert.Contains("教案数排行榜[第1周]", b.Html)
     End Sub
 
+    ' The ranking list shows a title with markup characters as text.
+    <Fact>
+    Public Sub RankingPageShowsATitleAsText()
+        Dim b = SiteData.Teacher("王五", "pw3")
+        Dim title = Unique("").Substring(0, 3) & "A&B<1>"
+        Dim link = Upload(b, "王五", title, "课件")
+        b.Get("doc.aspx?type=3&zh=" & Enc("王五") & "&bh=" & ResId(link) & "&score=5000")
+        b.Get("ph.aspx")
+        Assert.Contains("[数学][课件][王五]<a href=show.aspx?tea=王五 target=""_blank"">" & WebUtility.HtmlEncode(title) & "</a>", b.Html)
+    End Sub
+
     ' ---- a teacher's page ----
 
     <Fact>
@@ -328,6 +339,32 @@ Public Class FrontTests
         End Using
     End Function
 
+    ' A teacher who puts his own name in the link of another teacher's resource still only saves a
+    ' copy; savemyres.aspx stores only the resource formats of my/res.aspx and shows the title as text.
+    <Fact>
+    Public Sub SavemyresEditsOnlyOwnResourcesAndStoresOnlyResourceFormats()
+        Dim z = SiteData.Teacher("张三", "pw1")
+        Dim title = "A&B <1>" & Unique("")
+        Dim link = Upload(z, "张三", title)
+        Dim v = SiteData.Teacher("李四", "pw2")
+        Try
+            SetConfig("shareone", "FALSE", v, link, Function(h) h.Contains("老师正在浏览："))
+            v.Get(Regex.Replace(link, "&tea=[^&]*", "&tea=" & Enc("李四")))
+            Assert.DoesNotContain("李四老师正在编辑修改：", v.Html)
+            Dim save = WebUtility.HtmlDecode(Regex.Match(v.Html, "id=""t_url_save"" value=""([^""]*)""").Groups(1).Value)
+            Assert.Contains("\ADD\", save)
+
+            Dim parts = save.Split("\"c)
+            parts(4) = parts(4).Replace(".txt", ".aspx")
+            Assert.StartsWith("错误：无法保存文件", PostEditor(v, String.Join("\", parts), "copy by 李四"))
+            Assert.DoesNotContain("copy by 李四", v.Get("uploadfile/" & WebUtility.UrlDecode(parts(4))))
+
+            Assert.Equal("成功保存文件[" & WebUtility.HtmlEncode(title) & "]！正确：更新添加信息！", PostEditor(v, save, "copy by 李四"))
+        Finally
+            SetConfig("shareone", "TRUE", v, link, Function(h) h.Contains("老师正在编辑修改集体备课"))
+        End Try
+    End Sub
+
     <Fact>
     Public Sub DocShowsDetailsCommentsAndTakesARating()
         Dim z = SiteData.Teacher("张三", "pw1")
@@ -347,6 +384,15 @@ Public Class FrontTests
         v.Get("pinglun_add_del.aspx?type=1010&name=" & Enc("张三") & "&ID=" & id & "&comment=" & Enc("条理清楚的课件"))
         Assert.Contains("条理清楚的课件<br><br>", v.Get("doc.aspx?type=2" & q))
         Assert.StartsWith("暂无", v.Get("doc.aspx?type=1&zh=" & Enc("张三") & "&bh=0"))   ' unknown resource
+    End Sub
+
+    <Fact>
+    Public Sub DocShowsATitleAsText()
+        Dim z = SiteData.Teacher("张三", "pw1")
+        Dim title = "A&B <1>" & Unique("")
+        Dim id = ResId(Upload(z, "张三", title))
+        z.Get("doc.aspx?type=1&zh=" & Enc("张三") & "&bh=" & id)
+        Assert.Equal(WebUtility.HtmlEncode(title), DocField(z.Html, "标题"))
     End Sub
 
     <Fact>
@@ -373,6 +419,24 @@ Public Class FrontTests
         Assert.Equal(total, MyCommentTotal(v))
     End Sub
 
+    ' Only the one who wrote a comment deletes it.
+    <Fact>
+    Public Sub PinglunDeletesOnlyOwnComments()
+        Dim z = SiteData.Teacher("张三", "pw1")
+        Dim id = ResId(Upload(z, "张三", "评论" & Unique("")))
+        Dim v = SiteData.Teacher("李四", "pw2")
+        Dim q = "&zh=" & Enc("张三") & "&bh=" & id
+        Dim text = "评" & Unique("") & "例题很好"
+        Assert.StartsWith("OK", v.Get("pinglun_add_del.aspx?type=1010&name=" & Enc("张三") & "&ID=" & id & "&comment=" & Enc(text)))
+        Dim del = Regex.Match(v.Get("doc.aspx?type=2" & q), "DelCommentData\(""张三"",(\d+)," & id & ",1101\)")
+        Assert.True(del.Success)
+        Dim w = SiteData.Teacher("王五", "pw3")
+        Assert.DoesNotContain("OK", w.Get("pinglun_add_del.aspx?type=1101&name=" & Enc("张三") & "&ID=" & del.Groups(1).Value & "&resid=" & id))
+        Assert.Contains(text, w.Get("doc.aspx?type=2" & q))
+        w.Get("doc.aspx?type=1" & q)
+        Assert.Equal("1", DocField(w.Html, "评论次数"))
+    End Sub
+
     ' ---- messages, colleagues, terms ----
 
     <Fact>
@@ -389,6 +453,22 @@ Public Class FrontTests
         v.Get(del.Groups(1).Value)
         Assert.Contains("提示：影响数据行数1", v.Html)
         Assert.DoesNotContain(text, v.Html)
+    End Sub
+
+    ' Only the one who left a message deletes it there.
+    <Fact>
+    Public Sub TeaLiuyanDeletesOnlyOwnMessages()
+        Dim v = SiteData.Teacher("王五", "pw3")
+        v.Get("tea_liuyan.aspx?tea=" & Enc("张三"))
+        Dim text = "留言" & Unique("") & "周四听课"
+        v.Post("T_liu", text, "btn_liu", "x")
+        Dim del = Regex.Match(v.Html, text & "<br><font style=""font-weight: bold"">王五</font>[^<]*<a href=(tea_liuyan\.aspx\?tea=张三&id=\d+)>")
+        Assert.True(del.Success)
+        Dim l = SiteData.Teacher("李四", "pw2")
+        l.Get(del.Groups(1).Value)
+        Assert.DoesNotContain("提示：影响数据行数1", l.Html)
+        v.Get("tea_liuyan.aspx?tea=" & Enc("张三"))
+        Assert.Contains(text, v.Html)
     End Sub
 
     <Fact>
