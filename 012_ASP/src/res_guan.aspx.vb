@@ -64,7 +64,7 @@ Public Class my_res_guan
             Call BindXueQi()
             Call BindZhouCi()
         End If
-        If ("" <> Request.QueryString("haoma")) Then
+        If Page.IsPostBack = False And ("" <> Request.QueryString("haoma")) Then
             Call del_data()
         End If
     End Sub
@@ -98,7 +98,13 @@ Public Class my_res_guan
         '从COOKIES中获取
         Dim xingming As String = System.Web.HttpUtility.UrlDecode(Request.Cookies("mycount")("xingming"))
         Dim bianhao As Integer = Request.Cookies("mycount")("bianhao")
-        Dim hh As String = BLL.Res_del(dizhi, haoma, xueke, xueqi, leibie, zhouci, xingming, bianhao)
+        Dim hh As String = "<font color=red>错误：删除错误！</font>"
+        '只删除本人资源表中与这些值相同的一条
+        For Each r As DataRow In BLL.Res_bind(xueqi, zhouci, leibie, xingming).Rows
+            If r("号码").ToString.Trim = haoma And r("学科").ToString = xueke And r("类别").ToString = leibie And r("周次").ToString = zhouci.ToString And r("下载地址").ToString = dizhi Then
+                hh = BLL.Res_del(dizhi, haoma, xueke, xueqi, leibie, zhouci, xingming, bianhao)
+            End If
+        Next
         l_message.Text = hh
         bind_data()
         BLL = Nothing

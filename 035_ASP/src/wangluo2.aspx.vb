@@ -7,6 +7,9 @@ Public Partial Class my_wangluo2
     Inherits System.Web.UI.Page
 
     Protected Sub Page_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
+        If Not New MIRIRIA_FUNCTION().IfLogined() Then
+            Response.Redirect("../login.aspx")
+        End If
         
          Dim myurl  As String 
         

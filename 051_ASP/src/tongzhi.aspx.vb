@@ -77,7 +77,7 @@ Public Class guanli_tongzhi
                 filesize = System.Configuration.ConfigurationManager.AppSettings("upfilemaxsize")
                 filename = up.FileName
                 filesize2 = Math.Round(up.ContentLength / 1024000, 2)
-                filepath = Path.GetExtension(filename)
+                filepath = Path.GetExtension(filename).ToLower
                 If Not (filepath = ".doc" Or filepath = ".ppt" Or filepath = ".rar" Or filepath = ".zip" Or filepath = ".txt") Then
                     Message.Text = "错误提示：" & mycount & "老师：上传文件不符合格式要求，参考下面提示信息！"
                     Message.Text += "<br/>Word文件[.doc]<br />演示文稿[.PPT]<br />压缩文件[.rar或.zip]<br />记事本文件[.txt]"
@@ -123,6 +123,12 @@ Public Class guanli_tongzhi
         Dim miriria_func As New MIRIRIA_FUNCTION
         Dim mycount As String '作者
         mycount = System.Web.HttpUtility.UrlDecode(Request.Cookies("mycount").Item("xingming"))
+        '只删除本人发布的通知及其文件
+        Dim cn As New OleDb.OleDbConnection(System.Configuration.ConfigurationManager.AppSettings("ConnString") & Server.MapPath(System.Configuration.ConfigurationManager.AppSettings("CON_MAIN")))
+        Dim com As New OleDb.OleDbCommand("select count(*) from temp_tongzhi where id=? and trim(发布人)=? and 文件地址=?", cn)
+        com.Parameters.AddWithValue("?", id) : com.Parameters.AddWithValue("?", mycount.Trim()) : com.Parameters.AddWithValue("?", Request.QueryString("fname"))
+        cn.Open() : Dim mine As Integer = com.ExecuteScalar() : cn.Close()
+        If mine = 0 Then Exit Sub
         l_list.Text = miriria_func.TongZhi_delete(id)
         faname = Request.QueryString("fname")
         Try

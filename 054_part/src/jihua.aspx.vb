@@ -43,7 +43,7 @@ Partial Public Class my_jihua
             tmpsize = System.Configuration.ConfigurationManager.AppSettings("upfilemaxsize")
             Ofilename = up.FileName
             filesize = Math.Round((up.ContentLength / 1024000), 3)
-            fileContentType = System.IO.Path.GetExtension(Ofilename)
+            fileContentType = System.IO.Path.GetExtension(Ofilename).ToLower
             If fileContentType <> ".doc" And fileContentType <> ".ppt" And fileContentType <> ".rar" And fileContentType <> ".zip" And fileContentType <> ".txt" Then
                 Message.Text = "错误提示：" & my & "老师：上传文件不符合格式要求，参考下面提示信息！"
                 Message.Text += "<br/>Word文件[.doc]<br />演示文稿[.PPT]<br />压缩文件[.rar或.zip]<br />记事本文件[.txt]"
@@ -107,6 +107,12 @@ Partial Public Class my_jihua
     Sub delList(ByVal id As Integer)    '删除记录
         Dim NeatUploadExample As MIRIRIA_FUNCTION = New MIRIRIA_FUNCTION
         Dim my As String = HttpUtility.UrlDecode(Request.Cookies("mycount")("xingming"))
+        '只删除本人发布的计划总结及其文件
+        Dim cn As New OleDb.OleDbConnection(System.Configuration.ConfigurationManager.AppSettings("ConnString") & Server.MapPath(System.Configuration.ConfigurationManager.AppSettings("CON_MAIN")))
+        Dim com As New OleDb.OleDbCommand("select count(*) from temp_jihua where id=? and trim(发布人)=? and 文件地址=?", cn)
+        com.Parameters.AddWithValue("?", id) : com.Parameters.AddWithValue("?", my.Trim()) : com.Parameters.AddWithValue("?", Request.QueryString("fname"))
+        cn.Open() : Dim mine As Integer = com.ExecuteScalar() : cn.Close()
+        If mine = 0 Then Exit Sub
         l_list.Text = NeatUploadExample.JiHua_delete(id)
         Dim temp As String
         temp = Request.QueryString("fname")

@@ -23,7 +23,7 @@ Partial Public Class my_addlink
 
         Dim title As String = T_title.Text.Trim
         Dim link As String = T_link.Text.Trim
-        If title.Length < 2 Or link.Length < 2 Then
+        If title.Length < 2 Or link.Length < 2 Or Not Page.IsValid Then
             message.Text = "请检查标题或地址是否正确！"
         Else
             message.Text = miriria.Link_insert_geren(xingming, title, link, xueke, xingming, university)

@@ -83,6 +83,26 @@ Public Class TeacherTests
     End Sub
 
     <Fact>
+    Public Sub ResourceDeleteLinkOfAnotherTeacherDeletesNothing()
+        Dim owner = SiteData.Teacher("王五", "pw3")
+        Dim title = Unique("教案资源")
+        owner.Get("my/res.aspx")
+        owner.Post(New Dictionary(Of String, String) From {{"radio_type", "教案"}, {"t_biaoti", title}, {"btn_add", "x"}}, Files(owner.Field("up"), TextFile("plan " & title)))
+        Assert.Contains("信息更新正确！", Span(owner, "Message"))
+        owner.Get("my/res_guan.aspx")
+        owner.Post("btn_show_res", "x")
+        Dim row = Sql("王五", "select 号码, 学科, 下载地址 from res where 标题='" & title & "'").Split("|"c)
+        Dim del = WebUtility.HtmlDecode(Regex.Match(owner.Html, "href=""(res_guan\.aspx\?haoma=" & row(0) & "[^""]*)""").Groups(1).Value)
+        Assert.NotEqual("", del)
+        Dim t = SiteData.Teacher("张三", "pw1")
+        t.Get("my/" & del)
+        Assert.DoesNotContain("提示：删除成功！", Span(t, "l_message"))
+        Assert.True(IO.File.Exists(IO.Path.Combine(SiteDir(), "uploadfile", row(2))))
+        Assert.Equal("1", Sql("subject", "select count(*) from " & row(1) & " where 号码='" & row(0) & "'"))
+        Assert.Equal("1", Sql("main", "select count(*) from temp_top_1 where 号码='" & row(0) & "'"))
+    End Sub
+
+    <Fact>
     Public Sub ResourceUploadRefusesMissingTitleWrongTypeAndTooLargeFile()
         Dim t = SiteData.Teacher("李四", "pw2")
         t.Get("my/res.aspx")
@@ -265,6 +285,10 @@ Public Class TeacherTests
         t.Get("my/addlink.aspx")
         t.Post("T_title", "x", "T_link", "", "Btn_save", "x")
         Assert.Equal("请检查标题或地址是否正确！", Span(t, "message"))
+        Dim bad = Unique("无协议链接")
+        t.Post("T_title", bad, "T_link", "www.example.com", "Btn_save", "x")
+        Assert.Equal("请检查标题或地址是否正确！", Span(t, "message"))
+        Assert.Equal("0", Sql("王五", "select count(*) from link where 标题='" & bad & "'"))
         ' The box "推荐为公共资源" has no value attribute: a browser posts "on" when it is ticked.
         t.Post("T_title", mine, "T_link", "http://mine.example/", "ch_all", "", "Btn_save", "x")
         Assert.Equal("<font color=blue>提示：影响数据行数1</font>", Span(t, "message"))
@@ -309,6 +333,20 @@ Public Class TeacherTests
         Assert.DoesNotContain(title, t.Html)
         Assert.False(IO.File.Exists(file))
         Assert.Equal("0", Sql("main", "select count(*) from temp_tongzhi where 标题='" & title & "'"))
+
+        ' An allowed type in upper case, and a notice of another teacher that this one's delete link does not reach.
+        Dim upper = Unique("大写扩展名")
+        t.Post(New Dictionary(Of String, String) From {{"t_biaoti", upper}, {"t_neirong", "内容"}, {"btn_add", "x"}}, Files("up", TextFile("upper", ".TXT")))
+        Assert.Contains("影响数据行数1", Span(t, "Message"))
+        Dim upperFile = IO.Path.Combine(SiteDir(), "upload", "tongzhi", Sql("main", "select 文件地址 from temp_tongzhi where 标题='" & upper & "'"))
+        Assert.Equal("upper", IO.File.ReadAllText(upperFile))
+        Dim other = Unique("他人通知")
+        Dim otherFile = IO.Path.Combine(SiteDir(), "upload", "tongzhi", other & ".txt")
+        IO.File.WriteAllText(otherFile, "other")
+        Dim otherId = Sql("main", "insert into temp_tongzhi(标题,内容,发布人,年级,文件地址,紧急,其他) values('" & other & "','内容','李四',1,'" & other & ".txt',0,'wu'); select last_insert_rowid();")
+        t.Get("my/tongzhi.aspx?fname=" & other & ".txt&id=" & otherId)
+        Assert.Equal("1", Sql("main", "select count(*) from temp_tongzhi where id=" & otherId))
+        Assert.True(IO.File.Exists(otherFile))
     End Sub
 
     <Fact>
@@ -342,6 +380,20 @@ Public Class TeacherTests
         Next
         Assert.False(IO.File.Exists(IO.Path.Combine(SiteDir(), "upload", "jihua", planRow(2))))
         Assert.Equal("0", Sql("main", "select count(*) from temp_jihua where 标题 in ('" & plan & "','" & summary & "')"))
+
+        ' An allowed type in upper case, and a plan of another teacher that this one's delete link does not reach.
+        Dim upper = Unique("大写扩展名")
+        t.Get("my/jihua.aspx")
+        t.Post(New Dictionary(Of String, String) From {{"t_biaoti", upper}, {"t_neirong", "内容"}, {"btn_add", "x"}}, Files("up", TextFile("upper", ".TXT")))
+        Assert.Contains("影响数据行数1", Span(t, "Message"))
+        Assert.Equal("upper", IO.File.ReadAllText(IO.Path.Combine(SiteDir(), "upload", "jihua", Sql("main", "select 文件地址 from temp_jihua where 标题='" & upper & "'"))))
+        Dim other = Unique("他人计划")
+        Dim otherFile = IO.Path.Combine(SiteDir(), "upload", "jihua", other & ".txt")
+        IO.File.WriteAllText(otherFile, "other")
+        Dim otherId = Sql("main", "insert into temp_jihua(标题,内容,发布人,年级,学期,周次,文件地址,级别,类别,其他) values('" & other & "','内容','李四',1,1,1,'" & other & ".txt',0,0,'wu'); select last_insert_rowid();")
+        t.Get("my/jihua.aspx?fname=" & other & ".txt&id=" & otherId)
+        Assert.Equal("1", Sql("main", "select count(*) from temp_jihua where id=" & otherId))
+        Assert.True(IO.File.Exists(otherFile))
     End Sub
 
     <Fact>
@@ -353,6 +405,11 @@ Public Class TeacherTests
         Using response = RawGet(t, "my/wangluo2.aspx")
             Assert.Equal(HttpStatusCode.Found, response.StatusCode)
             Assert.StartsWith("http://www.resource-portal.example/get_bigsize.asp?" & details, response.Headers.Location.OriginalString)
+        End Using
+        ' wangluo2.aspx has no menu control: a visitor is sent to sign in there too.
+        Using response = RawGet(New Browser(), "my/wangluo2.aspx")
+            Assert.Equal(HttpStatusCode.Found, response.StatusCode)
+            Assert.EndsWith("/login.aspx", response.Headers.Location.OriginalString)
         End Using
     End Sub
 End Class
