@@ -4,9 +4,9 @@ set -euo pipefail
 cd "$(dirname "$0")"
 S=${SITE_DIR:-site}
 dotnet build App.vbproj -nologo -v q -c Release -clp:ErrorsOnly
-dotnet build 002_NeatUpload/src/Error413.csproj -nologo -v q -c Release -clp:ErrorsOnly
+dotnet build NeatUpload/Error413.csproj -nologo -v q -c Release -clp:ErrorsOnly
 mkdir -p $S/bin
-cp bin/Release/net48/App.dll bin/Release/net48/ExcelDataReader.dll 002_NeatUpload/src/bin/Release/net48/NeatUpload.Error413.dll $S/bin/
+cp bin/Release/net48/App.dll bin/Release/net48/ExcelDataReader.dll NeatUpload/bin/Release/net48/NeatUpload.Error413.dll $S/bin/
 dotnet msbuild App.vbproj -nologo -getProperty:PkgMicrosoft_CodeDom_Providers_DotNetCompilerPlatform > $S/bin/roslyn.path
 # Markup pages and user controls, each to its URL path.
 while read -r src url; do
