@@ -13,7 +13,7 @@ while read -r src url; do
   mkdir -p "$S/$(dirname "$url")"
   cp "$src" "$S/$url"
 done <<'LIST'
-006_part/src/ziyuan.aspx admin/ziyuan.aspx
+admin/ziyuan.aspx admin/ziyuan.aspx
 010_part/src/admin_loginout.aspx admin/admin_loginout.aspx
 015_part/src/tongji.aspx my/tongji.aspx
 016_part/src/xueqi_2.aspx admin/xueqi_2.aspx
