@@ -15,7 +15,7 @@ while read -r src url; do
 done <<'LIST'
 admin/ziyuan.aspx admin/ziyuan.aspx
 admin/admin_loginout.aspx admin/admin_loginout.aspx
-015_part/src/tongji.aspx my/tongji.aspx
+my/tongji.aspx my/tongji.aspx
 016_part/src/xueqi_2.aspx admin/xueqi_2.aspx
 017_part/src/res_main.aspx res_main.aspx
 021_ASP/src/toolbar.ascx admin/toolbar.ascx
