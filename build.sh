@@ -16,7 +16,7 @@ done <<'LIST'
 admin/ziyuan.aspx admin/ziyuan.aspx
 admin/admin_loginout.aspx admin/admin_loginout.aspx
 my/tongji.aspx my/tongji.aspx
-016_part/src/xueqi_2.aspx admin/xueqi_2.aspx
+admin/xueqi_2.aspx admin/xueqi_2.aspx
 017_part/src/res_main.aspx res_main.aspx
 021_ASP/src/toolbar.ascx admin/toolbar.ascx
 037_part/src/style.aspx my/style.aspx
