@@ -17,7 +17,7 @@ admin/ziyuan.aspx admin/ziyuan.aspx
 admin/admin_loginout.aspx admin/admin_loginout.aspx
 my/tongji.aspx my/tongji.aspx
 admin/xueqi_2.aspx admin/xueqi_2.aspx
-017_part/src/res_main.aspx res_main.aspx
+res_main.aspx res_main.aspx
 021_ASP/src/toolbar.ascx admin/toolbar.ascx
 037_part/src/style.aspx my/style.aspx
 042_part/src/school.aspx admin/school.aspx
