@@ -20,7 +20,7 @@ admin/xueqi_2.aspx admin/xueqi_2.aspx
 res_main.aspx res_main.aspx
 admin/toolbar.ascx admin/toolbar.ascx
 my/style.aspx my/style.aspx
-042_part/src/school.aspx admin/school.aspx
+admin/school.aspx admin/school.aspx
 044_part/src/pinglun_add_del.aspx pinglun_add_del.aspx
 049_part/src/login.aspx login.aspx
 054_part/src/jihua.aspx my/jihua.aspx
