@@ -21,7 +21,7 @@ res_main.aspx res_main.aspx
 admin/toolbar.ascx admin/toolbar.ascx
 my/style.aspx my/style.aspx
 admin/school.aspx admin/school.aspx
-044_part/src/pinglun_add_del.aspx pinglun_add_del.aspx
+pinglun_add_del.aspx pinglun_add_del.aspx
 049_part/src/login.aspx login.aspx
 054_part/src/jihua.aspx my/jihua.aspx
 056_part/src/show_top_res.aspx show_top_res.aspx
