@@ -23,7 +23,7 @@ my/style.aspx my/style.aspx
 admin/school.aspx admin/school.aspx
 pinglun_add_del.aspx pinglun_add_del.aspx
 login.aspx login.aspx
-054_part/src/jihua.aspx my/jihua.aspx
+my/jihua.aspx my/jihua.aspx
 056_part/src/show_top_res.aspx show_top_res.aspx
 062_part/src/tt.ascx admin/tt.ascx
 063_part/src/toolbutton.ascx my/toolbutton.ascx
