@@ -25,7 +25,7 @@ pinglun_add_del.aspx pinglun_add_del.aspx
 login.aspx login.aspx
 my/jihua.aspx my/jihua.aspx
 show_top_res.aspx show_top_res.aspx
-062_part/src/tt.ascx admin/tt.ascx
+admin/tt.ascx admin/tt.ascx
 063_part/src/toolbutton.ascx my/toolbutton.ascx
 064_part/src/show_tongzhi_all.aspx show_tongzhi_all.aspx
 065_part/src/show_jihua.aspx show_jihua.aspx
