@@ -26,7 +26,7 @@ login.aspx login.aspx
 my/jihua.aspx my/jihua.aspx
 show_top_res.aspx show_top_res.aspx
 admin/tt.ascx admin/tt.ascx
-063_part/src/toolbutton.ascx my/toolbutton.ascx
+my/toolbutton.ascx my/toolbutton.ascx
 064_part/src/show_tongzhi_all.aspx show_tongzhi_all.aspx
 065_part/src/show_jihua.aspx show_jihua.aspx
 066_part/src/nianji.aspx admin/nianji.aspx
