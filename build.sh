@@ -27,7 +27,7 @@ my/jihua.aspx my/jihua.aspx
 show_top_res.aspx show_top_res.aspx
 admin/tt.ascx admin/tt.ascx
 my/toolbutton.ascx my/toolbutton.ascx
-064_part/src/show_tongzhi_all.aspx show_tongzhi_all.aspx
+show_tongzhi_all.aspx show_tongzhi_all.aspx
 065_part/src/show_jihua.aspx show_jihua.aspx
 066_part/src/nianji.aspx admin/nianji.aspx
 LIST
