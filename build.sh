@@ -28,7 +28,7 @@ show_top_res.aspx show_top_res.aspx
 admin/tt.ascx admin/tt.ascx
 my/toolbutton.ascx my/toolbutton.ascx
 show_tongzhi_all.aspx show_tongzhi_all.aspx
-065_part/src/show_jihua.aspx show_jihua.aspx
+show_jihua.aspx show_jihua.aspx
 066_part/src/nianji.aspx admin/nianji.aspx
 LIST
 # The site's own machineKey, made with its web.config: it keys the sign-in cookies' sign.
