@@ -29,7 +29,7 @@ admin/tt.ascx admin/tt.ascx
 my/toolbutton.ascx my/toolbutton.ascx
 show_tongzhi_all.aspx show_tongzhi_all.aspx
 show_jihua.aspx show_jihua.aspx
-066_part/src/nianji.aspx admin/nianji.aspx
+admin/nianji.aspx admin/nianji.aspx
 LIST
 # The site's own machineKey, made with its web.config: it keys the sign-in cookies' sign.
 [ -f $S/web.config ] || sed "s|<system.web>|&\n    <machineKey validationKey=\"$(od -An -tx1 -N64 /dev/urandom | tr -d ' \n')\" />|" web.config > $S/web.config
