@@ -333,12 +333,12 @@ Public Class MIRIRIA_FUNCTION
     End Function
     Public Function MuBan_bind_neirongfengge() As DataTable
         Dim mb As New MIRIRIA_SQL
-        Dim fenbianlv As New DataTable
+        Dim neirongfengge As New DataTable
         Str = "select * from muban_zidingyi"
         Str = Str & " where trim(类别)=""内容风格"""
         Str = Str & " order by id"
-        fenbianlv = mb.Com_ExecuteTable(STR_CON_MAIN, Str)
-        MuBan_bind_neirongfengge = fenbianlv
+        neirongfengge = mb.Com_ExecuteTable(STR_CON_MAIN, Str)
+        MuBan_bind_neirongfengge = neirongfengge
 
     End Function
     '---------------------------------------------------资源-评论（res.aspx第一个）
@@ -568,16 +568,16 @@ Public Class MIRIRIA_FUNCTION
         Tea_zuoyouming = Tea_MySql.Com_ExecuteStr(STR_CON_TEA & xm.Trim & ".mdb", Str)
         Tea_MySql = Nothing
     End Function
-    '-----------------------------------------------读取同时
+    '-----------------------------------------------读取同事
     Public Function Tea_tongshi(ByVal xueke As String) As DataTable
-        Dim links As MIRIRIA_SQL
-        links = New MIRIRIA_SQL
-        Dim temp_links As DataTable
+        Dim tongshibind As MIRIRIA_SQL
+        tongshibind = New MIRIRIA_SQL
+        Dim tongshi As DataTable
         Str = "select * from t_docu where trim(学科)='" & SqlText(xueke.Trim) & "'"
         Str = Str & " order by 年级,姓名"
-        temp_links = links.Com_ExecuteTable(STR_CON_MAIN, Str)
-        Tea_tongshi = temp_links
-        links = Nothing
+        tongshi = tongshibind.Com_ExecuteTable(STR_CON_MAIN, Str)
+        Tea_tongshi = tongshi
+        tongshibind = Nothing
 
     End Function
     '-------------------------------------------------------读取年级
@@ -881,16 +881,16 @@ Public Class MIRIRIA_FUNCTION
     End Function
     Public Function Tongji_show_XueKe_top(ByVal xueqi As Integer, ByVal xueke As String, ByVal num As Integer, ByVal leibie As String, ByVal zhouci As Integer) As DataTable
         Dim tongji As New MIRIRIA_SQL
-        Dim wherestr As String
+        Dim order_str As String
         If zhouci = 0 Then
-            wherestr = leibie + "总数"
+            order_str = leibie + "总数"
         Else
-            wherestr = leibie + "_" + zhouci.ToString
+            order_str = leibie + "_" + zhouci.ToString
         End If
 
         Str = "select top " & num.ToString & " * from " & "tongji_" & xueqi.ToString
         Str = Str + " where trim(学科)=" & xueke
-        Str = Str + " order by " & wherestr & " DESC"
+        Str = Str + " order by " & order_str & " DESC"
 
         Tongji_show_XueKe_top = tongji.Com_ExecuteTable(STR_CON_MAIN, Str)
         tongji = Nothing
@@ -898,15 +898,15 @@ Public Class MIRIRIA_FUNCTION
 
     Public Function Tongji_show_top(ByVal xueqi As Integer, ByVal num As Integer, ByVal leibie As String, ByVal zhouci As Integer) As DataTable
         Dim tongji As New MIRIRIA_SQL
-        Dim wherestr As String
+        Dim order_str As String
         If zhouci = 0 Then
-            wherestr = leibie + "总数"
+            order_str = leibie + "总数"
         Else
-            wherestr = leibie + "_" + zhouci.ToString
+            order_str = leibie + "_" + zhouci.ToString
         End If
 
         Str = "select top " & num.ToString & " * from " & "tongji_" & xueqi.ToString
-        Str = Str & " order by " & wherestr & " DESC,姓名"
+        Str = Str & " order by " & order_str & " DESC,姓名"
         Tongji_show_top = tongji.Com_ExecuteTable(STR_CON_MAIN, Str)
         tongji = Nothing
     End Function
@@ -1172,14 +1172,14 @@ Public Class MIRIRIA_FUNCTION
     '-------------------------------------------绑定资源tea_res.aspx
     Public Function Res_bind(ByVal xueqi As Integer, ByVal zhouci As Integer, ByVal leibie As String, ByVal Tea_xingming As String) As DataTable
         Dim tea_res As New MIRIRIA_SQL
-        Dim bianhao As String
+        Dim shuoming As String
         Dim where_tj1 As String = " 1=1" '学期为0时为全部学期
         Dim where_tj2 As String = ""
         Dim where_tj3 As String = ""
 
-        bianhao = XueQi_shuoming(xueqi)
+        shuoming = XueQi_shuoming(xueqi)
         Str = "select 号码,学期 as xueqi,年级,类别,学科,标题,周次,时间,作者,下载地址,反思次数,评论次数,修改次数,阅读次数,"
-        Str = Str & "'" & SqlText(bianhao) & "' as 学期"
+        Str = Str & "'" & SqlText(shuoming) & "' as 学期"
         Str = Str & " from res "
         If xueqi > 0 Then
             where_tj1 = " 学期=" & xueqi.ToString
@@ -1188,7 +1188,7 @@ Public Class MIRIRIA_FUNCTION
             where_tj2 = " 周次=" & zhouci.ToString
         End If
         If leibie.Trim <> "全部" Then
-            where_tj3 = " trim(类别)=" & "'" + SqlText(leibie.ToString) + "'"
+            where_tj3 = " trim(类别)=" & "'" + SqlText(leibie) + "'"
         End If
         Str = Str & " where"
         Str = Str & where_tj1
@@ -1206,14 +1206,14 @@ Public Class MIRIRIA_FUNCTION
     End Function
     Public Function Res_bind_byShuLiang(ByVal shuliang As Integer, ByVal xueqi As Integer, ByVal zhouci As Integer, ByVal leibie As String, ByVal Tea_xingming As String) As DataTable
         Dim tea_res As New MIRIRIA_SQL
-        Dim bianhao As String
+        Dim shuoming As String
         Dim where_tj1 As String = " 1=1" '学期为0时为全部学期
         Dim where_tj2 As String = ""
         Dim where_tj3 As String = ""
 
-        bianhao = XueQi_shuoming(xueqi)
+        shuoming = XueQi_shuoming(xueqi)
         Str = "select top " & shuliang.ToString & " 号码,学期 as xueqi,年级,类别,学科,标题,周次,时间,作者,下载地址,反思次数,评论次数,修改次数,阅读次数,"
-        Str = Str & "'" & SqlText(bianhao) & "' as 学期"
+        Str = Str & "'" & SqlText(shuoming) & "' as 学期"
         Str = Str & " from res "
         If xueqi > 0 Then
             where_tj1 = " 学期=" & xueqi.ToString
@@ -1222,7 +1222,7 @@ Public Class MIRIRIA_FUNCTION
             where_tj2 = " 周次=" & zhouci.ToString
         End If
         If leibie.Trim <> "全部" Then
-            where_tj3 = " trim(类别)=" & "'" + SqlText(leibie.ToString) + "'"
+            where_tj3 = " trim(类别)=" & "'" + SqlText(leibie) + "'"
         End If
         Str = Str & " where"
         Str = Str & where_tj1
@@ -1242,14 +1242,14 @@ Public Class MIRIRIA_FUNCTION
     '------------------------------------------绑定集体资源tea_jiti.aspx
     Public Function Res_bind_jiti(ByVal xueqi As Integer, ByVal zhouci As Integer, ByVal leibie As String, ByVal xueke As String, ByVal nianji As Integer) As DataTable
         Dim tea_res As New MIRIRIA_SQL
-        Dim bianhao As String
+        Dim shuoming As String
         Dim where_tj1 As String = " 1=1" '学期为0时为全部学期
         Dim where_tj2 As String = ""
         Dim where_tj3 As String = ""
 
-        bianhao = XueQi_shuoming(xueqi)
+        shuoming = XueQi_shuoming(xueqi)
         Str = "select 号码,年级,类别,学科,标题,周次,时间,作者,下载地址,"
-        Str = Str & "'" & SqlText(bianhao) & "' as 学期"
+        Str = Str & "'" & SqlText(shuoming) & "' as 学期"
         Str = Str & " from " & xueke.Trim
         If xueqi > 0 Then
             where_tj1 = " 学期=" & xueqi.ToString
@@ -1258,7 +1258,7 @@ Public Class MIRIRIA_FUNCTION
             where_tj2 = " 周次=" & zhouci.ToString
         End If
         If leibie.Trim <> "全部" Then
-            where_tj3 = " trim(类别)=" & "'" + SqlText(leibie.ToString) + "'"
+            where_tj3 = " trim(类别)=" & "'" + SqlText(leibie) + "'"
         End If
         Str = Str & " where"
         Str = Str & where_tj1
@@ -1280,14 +1280,14 @@ Public Class MIRIRIA_FUNCTION
     End Function
     Public Function Res_bind_jiti_byShuliang(ByVal shuliang As Integer, ByVal xueqi As Integer, ByVal zhouci As Integer, ByVal leibie As String, ByVal xueke As String, ByVal nianji As Integer) As DataTable
         Dim tea_res As New MIRIRIA_SQL
-        Dim bianhao As String
+        Dim shuoming As String
         Dim where_tj1 As String = " 1=1" '学期为0时为全部学期
         Dim where_tj2 As String = ""
         Dim where_tj3 As String = ""
 
-        bianhao = XueQi_shuoming(xueqi)
+        shuoming = XueQi_shuoming(xueqi)
         Str = "select top " & shuliang.ToString & " 号码,年级,类别,学科,标题,周次,时间,作者,下载地址,"
-        Str = Str & "'" & SqlText(bianhao) & "' as 学期"
+        Str = Str & "'" & SqlText(shuoming) & "' as 学期"
         Str = Str & " from " & xueke.Trim
         If xueqi > 0 Then
             where_tj1 = " 学期=" & xueqi.ToString
@@ -1296,7 +1296,7 @@ Public Class MIRIRIA_FUNCTION
             where_tj2 = " 周次=" & zhouci.ToString
         End If
         If leibie.Trim <> "全部" Then
-            where_tj3 = " trim(类别)=" & "'" + SqlText(leibie.ToString) + "'"
+            where_tj3 = " trim(类别)=" & "'" + SqlText(leibie) + "'"
         End If
         Str = Str & " where"
         Str = Str & where_tj1
@@ -1338,7 +1338,7 @@ Public Class MIRIRIA_FUNCTION
             where_tj2 = " 周次=" & zhouci.ToString
         End If
         If leibie.Trim <> "全部" Then
-            where_tj3 = " trim(类别)=" & "'" + SqlText(leibie.ToString) + "'"
+            where_tj3 = " trim(类别)=" & "'" + SqlText(leibie) + "'"
         End If
         Str = Str & " where"
         Str = Str & where_tj1
@@ -1398,7 +1398,7 @@ Public Class MIRIRIA_FUNCTION
         Bind_subject_Radio = xueke
 
     End Function
-    '--------------------------绑定年级
+    '--------------------------绑定学期
 
     Public Function Bind_xueqi_drop() As DataTable
         Dim xueqi As New MIRIRIA_SQL
