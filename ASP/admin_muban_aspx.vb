@@ -31,8 +31,8 @@ Namespace ASP
                 dependencies(1) = "~/admin/muban.aspx.vb"
                 dependencies(2) = "~/admin/toolbar.ascx"
                 dependencies(3) = "~/admin/toolbar.ascx.vb"
-                ' The page markup, its code file and the toolbar's markup and code are all listed,
-                ' so editing any of them invalidates this page.
+                ' The page markup, its code file and the toolbar's markup and code are all listed
+                ' as the response's file dependencies (for output caching).
                 __fileDependencies = GetWrappedFileDependencies(dependencies)
                 __initialized = True
             End If

@@ -109,7 +109,7 @@ Partial Public Class admin_muban
     End Sub
 
     ''' <summary>
-    ''' Same header check as the standard sheet, applied to sheet2.
+    ''' Header check like the standard sheet's, applied to sheet2, with 类别 in place of 颜色.
     ''' </summary>
     Protected Sub btn_yanzheng_zidingyi_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btn_yanzheng_zidingyi.Click
         Dim ds As New DataSet
