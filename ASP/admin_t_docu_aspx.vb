@@ -6,8 +6,8 @@ Namespace ASP
 
 ''' <summary>
 ''' Page class for the teacher management page, built from t_docu.aspx on top of the admin_t_docu
-''' code-behind. The control tree below matches the markup one-to-one, so any change to controls,
-''' their order or their attributes belongs in t_docu.aspx rather than here.
+''' code-behind. The control tree below matches the markup one-to-one; web.config maps the URL to
+''' this class, so a change to controls, their order or their attributes must be made here too.
 ''' </summary>
 <System.Runtime.CompilerServices.CompilerGlobalScope()> _
 Public Class admin_t_docu_aspx
@@ -25,8 +25,8 @@ Public Class admin_t_docu_aspx
         MyBase.New()
         Me.AppRelativeVirtualPath = "~/admin/t_docu.aspx"
         If Not __initialized Then
-            ' Editing any of these six files (page, code-behind, and both user controls with their
-            ' code-behind) invalidates this page type, so the next request rebuilds it.
+            ' These six files (page, code-behind, and both user controls with their code-behind)
+            ' become the response's file dependencies (for output caching).
             __fileDependencies = GetWrappedFileDependencies(New String() {"~/admin/t_docu.aspx", "~/admin/t_docu.aspx.vb", "~/admin/toolbar.ascx", "~/admin/toolbar.ascx.vb", "~/admin/tt.ascx", "~/admin/tt.ascx.vb"})
             __initialized = True
         End If

@@ -169,9 +169,9 @@ Public Class admin_t_docu
     Private Sub grid_DeleteCommand(ByVal source As Object, ByVal e As DataGridCommandEventArgs) Handles grid.DeleteCommand
 
         Dim id As Integer = CInt(e.Item.Cells(1).Text.Trim())
-        Dim password As String = e.Item.Cells(2).Text.Trim()
+        Dim name As String = e.Item.Cells(2).Text.Trim()
         '删除文件sno.mdb
-        Dim s_file_mdb As String = password + ".mdb"
+        Dim s_file_mdb As String = name + ".mdb"
 
 
         '判断文件
@@ -201,10 +201,10 @@ Public Class admin_t_docu
 
 
         tb = e.Item.Cells(2).Controls(0)
-        password = tb.Text.Trim
+        name = tb.Text.Trim
 
         tb = e.Item.Cells(3).Controls(0)
-        name = tb.Text.Trim
+        password = tb.Text.Trim
 
         tb = e.Item.Cells(4).Controls(0)
         lesson = tb.Text.Trim
@@ -222,7 +222,7 @@ Public Class admin_t_docu
         '更新到数据库
         Dim lesson_up As New MIRIRIA_FUNCTION_ADMIN
         message.Text = lesson_up.Tea_update( _
-            CInt(number), password, name, lesson, clazz, CInt(grade), CInt(level))
+            CInt(number), name, password, lesson, clazz, CInt(grade), CInt(level))
         lesson_up = Nothing
 
         grid.EditItemIndex = -1
@@ -235,10 +235,10 @@ Public Class admin_t_docu
 
         If f_up.HasFile Then
 
-            Dim txtFile As String = Path.GetExtension(f_up.FileName)
+            Dim extension As String = Path.GetExtension(f_up.FileName)
 
             '只能上传xls文件
-            If txtFile <> ".xls" Then
+            If extension <> ".xls" Then
                 message.Text = "错误：文件类型不正确！(电子表格文件.xls)"
                 Exit Sub
             End If
