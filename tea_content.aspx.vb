@@ -17,7 +17,6 @@ Public Class tea_content
         Dim zhouci As String = Request.QueryString("zhouci")
         Dim leibie As String = Request.QueryString("leibie")
         Dim tea As String = System.Web.HttpUtility.UrlDecode(Request.QueryString("tea"))
-        Dim teacher As String = tea
         Dim xueke As String = Request.QueryString("xueke")
         Dim nianji As Integer = Request.QueryString("nianji")
         Dim jishu As Integer
