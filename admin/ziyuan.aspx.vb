@@ -14,7 +14,7 @@ Partial Public Class admin_ziyuan
         End If
         '定义
         Dim bianhao As Integer = t_bianhao.Text.Trim, mingcheng As String = t_mingcheng.Text.Trim, zhangjie As Integer = ch_zhangjie.Checked
-        '实例化一个WHH_FUNCTION_ADMIN
+        '实例化一个MIRIRIA_FUNCTION_ADMIN
         Dim MIRIRIA_FUNCTION_ADMIN As New MIRIRIA_FUNCTION_ADMIN
         '添加
         message.Text = MIRIRIA_FUNCTION_ADMIN.LanMu_add(bianhao, mingcheng, zhangjie)
@@ -53,7 +53,7 @@ Partial Public Class admin_ziyuan
     Private Sub grid_UpdateCommand(ByVal source As Object, ByVal e As DataGridCommandEventArgs) Handles grid.UpdateCommand
         '申明文本框
         Dim tex As New TextBox
-        Dim bianhao As String, mingcheng As String, zhangjie As String, daihao As String
+        Dim bianhao As String, shunxu As String, mingcheng As String, zhangjie As String
 
         ' The number is read from the cell text. Cells 2–4 are read from their first control,
         ' which must be a TextBox or the cast throws.
@@ -61,19 +61,19 @@ Partial Public Class admin_ziyuan
         '获取第三列内所包含的控件
         tex = e.Item.Cells(2).Controls(0)
         '取值
-        mingcheng = tex.Text.Trim()
+        shunxu = tex.Text.Trim()
         tex = e.Item.Cells(3).Controls(0)
         '取值
-        zhangjie = tex.Text
+        mingcheng = tex.Text
         tex = e.Item.Cells(4).Controls(0)
         '取值
-        daihao = tex.Text
+        zhangjie = tex.Text
 
-        '实例化一个WHH_FUNCTION_ADMIN
+        '实例化一个MIRIRIA_FUNCTION_ADMIN
         Dim MIRIRIA_FUNCTION_ADMIN As New MIRIRIA_FUNCTION_ADMIN
 
-        ' The name is HTML-encoded before it goes into the Label.
-        message.Text = MIRIRIA_FUNCTION_ADMIN.LanMu_Type_update(bianhao, mingcheng, zhangjie, daihao) & "<br>" & Server.HtmlEncode(mingcheng)
+        ' The display order text is HTML-encoded before it goes into the Label.
+        message.Text = MIRIRIA_FUNCTION_ADMIN.LanMu_Type_update(bianhao, shunxu, mingcheng, zhangjie) & "<br>" & Server.HtmlEncode(shunxu)
         MIRIRIA_FUNCTION_ADMIN = Nothing
         ' Leave edit mode before rebinding so the grid shows plain rows.
         grid.EditItemIndex = -1
