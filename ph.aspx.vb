@@ -13,9 +13,9 @@ Public Class ResourceRankingPage
 
     Protected WithEvents l_fenlei As Global.System.Web.UI.WebControls.Label
 
-    Protected WithEvents LeftResourceLabel As Global.System.Web.UI.WebControls.Label
+    Protected WithEvents L_ziyuan As Global.System.Web.UI.WebControls.Label
 
-    Protected WithEvents RightResourceLabel As Global.System.Web.UI.WebControls.Label
+    Protected WithEvents R_ziyuan As Global.System.Web.UI.WebControls.Label
 
     Protected WithEvents foot1 As Global.ASP.foot_ascx
 
@@ -320,8 +320,8 @@ Public Class ResourceRankingPage
         Next
 
 
-        LeftResourceLabel.Text = leftS
-        RightResourceLabel.Text = rightS
+        L_ziyuan.Text = leftS
+        R_ziyuan.Text = rightS
 
 
         temprestu.Dispose()

@@ -26,7 +26,7 @@ Namespace ASP
                 dependencies(1) = "~/ph.aspx.vb"
                 dependencies(2) = "~/foot.ascx"
                 dependencies(3) = "~/foot.ascx.vb"
-                ' A change to any of these four files invalidates this page class.
+                ' These four files become the response's file dependencies (for output caching).
                 s_fileDependencies = GetWrappedFileDependencies(dependencies)
                 s_initialized = True
             End If
@@ -148,21 +148,21 @@ Namespace ASP
         End Function
 
         <DebuggerNonUserCode()>
-        Private Function BuildLeftResourceLabel() As Label
+        Private Function BuildL_ziyuan() As Label
             Dim label As New Label()
-            LeftResourceLabel = label
+            L_ziyuan = label
             label.ApplyStyleSheetSkin(Me)
-            ' FindControl and posted data use the ID "L_ziyuan", not the field name.
+            ' FindControl finds this label by the ID "L_ziyuan".
             label.ID = "L_ziyuan"
             Return label
         End Function
 
         <DebuggerNonUserCode()>
-        Private Function BuildRightResourceLabel() As Label
+        Private Function BuildR_ziyuan() As Label
             Dim label As New Label()
-            RightResourceLabel = label
+            R_ziyuan = label
             label.ApplyStyleSheetSkin(Me)
-            ' FindControl and posted data use the ID "R_ziyuan", not the field name.
+            ' FindControl finds this label by the ID "R_ziyuan".
             label.ID = "R_ziyuan"
             Return label
         End Function
@@ -211,12 +211,12 @@ Namespace ASP
             categoryLabel = BuildCategoryLabel()
             parser.AddParsedSubObject(categoryLabel)
             parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(2718, 668, False))
-            leftLabel = BuildLeftResourceLabel()
+            leftLabel = BuildL_ziyuan()
             parser.AddParsedSubObject(leftLabel)
             ' The ul and div closed here are opened in the text before the left label, so the two
             ' must be edited together.
             parser.AddParsedSubObject(New LiteralControl(vbCrLf & "                                        </ul>" & vbCrLf & "                                    </div>" & vbCrLf & "                                    <div class=""tb"">" & vbCrLf & "                                        <ul>" & vbCrLf & "                                            "))
-            rightLabel = BuildRightResourceLabel()
+            rightLabel = BuildR_ziyuan()
             parser.AddParsedSubObject(rightLabel)
             parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(3386, 598, True))
             footer = BuildFooter()
