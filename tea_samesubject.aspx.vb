@@ -43,17 +43,17 @@ Partial Class tea_samesubject
         Dim mywht As New MIRIRIA_FUNCTION
         Dim dt As New DataTable
 
-        Dim shijuan, xueke As String
-        Dim headerHtml As String = ""
+        Dim tea, xueke As String
+        Dim listHtml As String = ""
 
         Dim findflag, zncl, count As Integer
 
         count = 0
-        '*************到首页接收传过来的试卷号 usc************
-        shijuan = Request.QueryString("tea")
+        '*************接收传过来的教师姓名 tea************
+        tea = Request.QueryString("tea")
         '*************判断选择的学科 xueke************
-        xueke = mywht.Tea_xueke(shijuan)
-        '*************判断班级学生列表 dt************
+        xueke = mywht.Tea_xueke(tea)
+        '*************同学科教师列表 dt************
         dt = mywht.Tea_tongshi(xueke)
         L_tongshi.Text = ""
         findflag = 0 '默认还未查找到这个学生
@@ -63,16 +63,16 @@ Partial Class tea_samesubject
         '*************界面输出************
         For i = 0 To dt.Rows.Count - 1
             Dim xingming As String = Convert.ToString(dt.Rows(i).Item("姓名"))
-            headerHtml = headerHtml & "<div class=mydiv>"
-            headerHtml += "    <a href=""show.aspx?tea=" + HttpUtility.HtmlEncode(HttpUtility.UrlEncode(xingming)) + """ target=""_parent"">"
-            headerHtml += "    <img src=""photo/" + HttpUtility.HtmlEncode(Uri.EscapeDataString(xingming)) + ".jpg"" width=50px height=50px border=0><br>" + _
+            listHtml = listHtml & "<div class=mydiv>"
+            listHtml += "    <a href=""show.aspx?tea=" + HttpUtility.HtmlEncode(HttpUtility.UrlEncode(xingming)) + """ target=""_parent"">"
+            listHtml += "    <img src=""photo/" + HttpUtility.HtmlEncode(Uri.EscapeDataString(xingming)) + ".jpg"" width=50px height=50px border=0><br>" + _
                       "年级：" + HttpUtility.HtmlEncode(Convert.ToString(dt.Rows(i).Item("年级"))) + "<br>" + _
                       "班级：" + HttpUtility.HtmlEncode(Convert.ToString(dt.Rows(i).Item("班级"))) + "<br>" + _
                       "姓名：" + HttpUtility.HtmlEncode(xingming) + "</a>"
-            headerHtml = headerHtml & "</div>"
+            listHtml = listHtml & "</div>"
 
         Next
-        '*************插入头************
-        L_tongshi.Text = headerHtml
+        '*************写入列表************
+        L_tongshi.Text = listHtml
     End Sub 'Page_Load
 End Class

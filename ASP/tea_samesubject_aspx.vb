@@ -35,8 +35,7 @@ Namespace ASP
 
         <System.Diagnostics.DebuggerNonUserCode()> _
         Private Function __BuildControlTitle() As HtmlTitle
-            Dim titleControl As HtmlTitle = New HtmlTitle()
-            Return titleControl
+            Return New HtmlTitle()
         End Function
 
         <System.Diagnostics.DebuggerNonUserCode()> _
