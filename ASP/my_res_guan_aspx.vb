@@ -329,8 +329,8 @@ Public Class my_res_guan_aspx
         Dim showButton As Button
         Dim grid As GridView
         Dim parser As IParserAccessor = formControl
-        ' This writes the first 789 characters of the string resource as literal markup. The
-        ' closing literal resumes at offset 789 for 493 characters, ending at 1282. Both offsets
+        ' This writes the first 789 bytes of the string resource as literal markup. The
+        ' closing literal resumes at offset 789 for 493 bytes, ending at 1282. Both offsets
         ' depend on the resource content and must stay contiguous.
         parser.AddParsedSubObject(Me.CreateResourceBasedLiteralControl(0, 789, False))
         toolButton = __BuildControltoolbutton1()

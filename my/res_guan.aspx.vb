@@ -54,7 +54,7 @@ Public Class my_res_guan
     '''</summary>
     Protected ReadOnly Property ApplicationInstance() As Global.System.Web.HttpApplication
         Get
-            Return CType(Me.Context.ApplicationInstance, Global.System.Web.HttpApplication)
+            Return Me.Context.ApplicationInstance
         End Get
     End Property
 
