@@ -43,8 +43,7 @@ Namespace ASP
 
         <System.Diagnostics.DebuggerNonUserCode()> _
         Private Function __BuildControl__control2() As Global.System.Web.UI.HtmlControls.HtmlTitle
-            Dim title As Global.System.Web.UI.HtmlControls.HtmlTitle = New Global.System.Web.UI.HtmlControls.HtmlTitle()
-            Return title
+            Return New Global.System.Web.UI.HtmlControls.HtmlTitle()
         End Function
 
         <System.Diagnostics.DebuggerNonUserCode()> _
@@ -67,7 +66,7 @@ Namespace ASP
             head.ID = "Head1"
             Dim title As Global.System.Web.UI.HtmlControls.HtmlTitle = Me.__BuildControl__control2()
             Dim link As Global.System.Web.UI.HtmlControls.HtmlLink
-            Dim parser As Global.System.Web.UI.IParserAccessor = CType(head, Global.System.Web.UI.IParserAccessor)
+            Dim parser As Global.System.Web.UI.IParserAccessor = head
             parser.AddParsedSubObject(title)
             link = Me.__BuildControl__control3()
             parser.AddParsedSubObject(link)
@@ -132,7 +131,7 @@ Namespace ASP
             Me.form1 = form
             form.ID = "form1"
             Dim grid As Global.System.Web.UI.WebControls.GridView
-            Dim parser As Global.System.Web.UI.IParserAccessor = CType(form, Global.System.Web.UI.IParserAccessor)
+            Dim parser As Global.System.Web.UI.IParserAccessor = form
             ' These literals keep the markup's whitespace around the grid.
             parser.AddParsedSubObject(New Global.System.Web.UI.LiteralControl("       " & vbCrLf & " " & vbCrLf & "   "))
             grid = Me.__BuildControlg()
@@ -147,7 +146,7 @@ Namespace ASP
             Me.InitializeCulture()
             Dim head As Global.System.Web.UI.HtmlControls.HtmlHead
             Dim form As Global.System.Web.UI.HtmlControls.HtmlForm
-            Dim parser As Global.System.Web.UI.IParserAccessor = CType(__ctrl, Global.System.Web.UI.IParserAccessor)
+            Dim parser As Global.System.Web.UI.IParserAccessor = __ctrl
             ' Render order follows the order in which children are added, so the doctype must come
             ' first and the closing tags last.
             parser.AddParsedSubObject(New Global.System.Web.UI.LiteralControl(vbCrLf & "<!DOCTYPE html PUBLIC ""-//W3C//DTD XHTML 1.0 Transitional//EN"" ""http://www.w3.org/TR/xhtml1/DTD/xhtml1-transitional.dtd"">" & vbCrLf & "<html xmlns=""http://www.w3.org/1999/xhtml"">" & vbCrLf))
