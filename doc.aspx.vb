@@ -36,14 +36,14 @@ Partial Public Class doc
     End Sub
     Public Sub ShowPingLun(ByVal zuozhe As String, ByVal bh As String)
         Dim fun As New MIRIRIA_FUNCTION
-        Dim addr As String
+        Dim liuyanren As String
         If IsNothing(Request.Cookies("mycount")) = False Then
-            addr = HttpUtility.UrlDecode(Request.Cookies("mycount").Item("xingming"))
+            liuyanren = HttpUtility.UrlDecode(Request.Cookies("mycount").Item("xingming"))
         Else
-            addr = "未登录"
+            liuyanren = "未登录"
         End If
         Dim str As String
-        str = fun.PingLun_bind(bh, zuozhe, addr)
+        str = fun.PingLun_bind(bh, zuozhe, liuyanren)
         Response.Write(str)
         fun = Nothing
     End Sub
