@@ -160,10 +160,10 @@ Partial Public Class my_tongji
         Dim lanmu_str, show_count_column As String
         Dim show_count As New DataTable
         Dim lanmu_list As New DataTable
-        Dim dict_zhouci As Integer
+        Dim zhouci As Integer
 
         Dim xueqi As Integer
-        dict_zhouci = drop_zhouci.SelectedValue
+        zhouci = drop_zhouci.SelectedValue
         zongzhoushu = mywhh.Bind_Zong_zhoushu()
         lanmu_list = mywhh.Lanmu_Bind_tab()
         xueqi = drop_xueqi.SelectedValue
@@ -171,11 +171,11 @@ Partial Public Class my_tongji
         lanmu_str = "姓名,学科,年级,总数,"
         Dim lanmu_chuanru As String
         lanmu_chuanru = ""
-        If Not dict_zhouci = 0 Then
+        If Not zhouci = 0 Then
             For i = 0 To lanmu_list.Rows.Count - 1
-                lanmu_chuanru += lanmu_list.Rows(i)(0) + "_" + dict_zhouci.ToString + ","
+                lanmu_chuanru += lanmu_list.Rows(i)(0) + "_" + zhouci.ToString + ","
             Next
-            lanmu_chuanru += "评论_" + dict_zhouci.ToString
+            lanmu_chuanru += "评论_" + zhouci.ToString
 
         Else
             For i = 0 To lanmu_list.Rows.Count - 1
