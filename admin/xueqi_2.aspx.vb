@@ -37,18 +37,18 @@ Public Class admin_xueqi_2
     End Sub
 
     Sub BindData()
-        Dim miriria_sql As MIRIRIA_FUNCTION_ADMIN = New MIRIRIA_FUNCTION_ADMIN
-        grid.DataSource = miriria_sql.XueQi_show
+        Dim miriria As MIRIRIA_FUNCTION_ADMIN = New MIRIRIA_FUNCTION_ADMIN
+        grid.DataSource = miriria.XueQi_show
         grid.DataBind()
-        miriria_sql = Nothing
+        miriria = Nothing
     End Sub
 
     Public Function save(ByVal ming As String, ByVal zhi As String) As String
         Dim node As XmlElement
         Try
-            Dim root As String = Server.MapPath("../web.config")
+            Dim path As String = Server.MapPath("../web.config")
             Dim xml As New XmlDocument
-            xml.Load(root)
+            xml.Load(path)
             Dim xnl As XmlNodeList = xml.DocumentElement.SelectNodes("*")
             For Each node In xnl
                 If node.Name.ToLower = "appsettings" Then
@@ -69,35 +69,35 @@ Public Class admin_xueqi_2
                 End If
             Next
             ' Writing web.config makes ASP.NET restart the application.
-            xml.Save(root)
+            xml.Save(path)
             Return "提示：修改完成！"
         Catch ex As Exception
             Return "提示：修改错误！"
         End Try
     End Function
     Public Function show(ByVal ming As String) As String
-        Dim nde As XmlElement
+        Dim node As XmlElement
         Try
-            Dim root As String = Server.MapPath("../web.config")
+            Dim path As String = Server.MapPath("../web.config")
             Dim xml As New XmlDocument
-            xml.Load(root)
-            Dim xt As String = ""
+            xml.Load(path)
+            Dim zhi As String = ""
             Dim xnl As XmlNodeList = xml.DocumentElement.SelectNodes("*")
-            For Each nde In xnl
-                If nde.Name.ToLower = "appsettings" Then
+            For Each node In xnl
+                If node.Name.ToLower = "appsettings" Then
                     Dim xnl2 As XmlNodeList
-                    xnl2 = nde.SelectNodes("add")
+                    xnl2 = node.SelectNodes("add")
                     If xnl2.Count > 0 Then
-                        For Each nde2 As XmlElement In xnl2
-                            If nde2.Attributes("key").InnerXml = ming Then
-                                xt = nde2.Attributes("value").Value
+                        For Each node2 As XmlElement In xnl2
+                            If node2.Attributes("key").InnerXml = ming Then
+                                zhi = node2.Attributes("value").Value
                                 Exit For
                             End If
                         Next
                     End If
                 End If
             Next
-            Return xt
+            Return zhi
         Catch ex As Exception
             ' This message is returned as the value, so Page_Load puts it in the textbox.
             Return "提示：意外错误！" & ex.Message
