@@ -62,8 +62,8 @@ Namespace ASP
         Private Function __BuildControltoolbutton1() As my_toolbutton_ascx
             Dim control As New my_toolbutton_ascx()
             toolbutton1 = control
-            CType(control, System.Web.UI.UserControl).InitializeAsUserControl(Me.Page)
-            CType(control, System.Web.UI.Control).ID = "toolbutton1"
+            control.InitializeAsUserControl(Me.Page)
+            control.ID = "toolbutton1"
             Return control
         End Function
 
