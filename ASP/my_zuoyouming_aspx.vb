@@ -36,8 +36,7 @@ Namespace ASP
 
         <DebuggerNonUserCode()> _
         Private Function __BuildControl__control3() As HtmlTitle
-            Dim title As New HtmlTitle()
-            Return title
+            Return New HtmlTitle()
         End Function
 
         <DebuggerNonUserCode()> _
@@ -66,8 +65,8 @@ Namespace ASP
         Private Function __BuildControltoolbutton1() As my_toolbutton_ascx
             Dim ctrl As New my_toolbutton_ascx()
             Me.toolbutton1 = ctrl
-            CType(ctrl, UserControl).InitializeAsUserControl(Me.Page)
-            CType(ctrl, Control).ID = "toolbutton1"
+            ctrl.InitializeAsUserControl(Me.Page)
+            ctrl.ID = "toolbutton1"
             Return ctrl
         End Function
 
@@ -75,7 +74,7 @@ Namespace ASP
         Private Function __BuildControlT_zuoyouming() As TextBox
             Dim ctrl As New TextBox()
             Me.T_zuoyouming = ctrl
-            ctrl.ApplyStyleSheetSkin(CType(Me, Page))
+            ctrl.ApplyStyleSheetSkin(Me)
             ctrl.ID = "T_zuoyouming"
             ctrl.Height = New Unit(140.0R, UnitType.Pixel)
             ctrl.MaxLength = 200
@@ -88,7 +87,7 @@ Namespace ASP
         Private Function __BuildControlBtn_save() As Button
             Dim ctrl As New Button()
             Me.Btn_save = ctrl
-            ctrl.ApplyStyleSheetSkin(CType(Me, Page))
+            ctrl.ApplyStyleSheetSkin(Me)
             ctrl.ID = "Btn_save"
             ctrl.Text = "保存"
             ctrl.CssClass = "btn"
@@ -99,7 +98,7 @@ Namespace ASP
         Private Function __BuildControlmessage() As Label
             Dim ctrl As New Label()
             Me.message = ctrl
-            ctrl.ApplyStyleSheetSkin(CType(Me, Page))
+            ctrl.ApplyStyleSheetSkin(Me)
             ctrl.ID = "message"
             Return ctrl
         End Function
