@@ -2,14 +2,14 @@ Partial Public Class print_1
     Inherits System.Web.UI.Page
     
     Protected Sub Page_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
-        Dim tel As String = Request("name")
+        Dim name As String = Request("name")
         Dim url As String = Request("url")
         Dim title As String = Request("title")
-        tel = Server.UrlDecode(tel)
+        name = Server.UrlDecode(name)
         url = Server.UrlDecode(url)
         title = Server.UrlDecode(title)
         Dim MIRIRIA_FUNCTION As New MIRIRIA_FUNCTION
-            Dim returnstr As String = MIRIRIA_FUNCTION.Print_add(tel, url, title)
+            Dim returnstr As String = MIRIRIA_FUNCTION.Print_add(name, url, title)
             If returnstr = "<font color=blue>提示：添加正确</font>" Then
                 returnstr = "OK"
             End If
