@@ -43,7 +43,7 @@ Public Class XML_page
     '''</summary>
     Protected ReadOnly Property ApplicationInstance() As Global.System.Web.HttpApplication
         Get
-            Return CType(Me.Context.ApplicationInstance, Global.System.Web.HttpApplication)
+            Return Me.Context.ApplicationInstance
         End Get
     End Property
 
@@ -52,15 +52,15 @@ Public Class XML_page
     End Sub
 
     Protected Sub Button1_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Button1.Click
-        Dim strDirPath As String     '目录地址
+        Dim strConfigPath As String     '配置文件地址
         Dim xmlDoc As XmlDocument
         Dim xNameList As XmlNodeList
         Dim xNodeChildList As XmlNodeList
         Dim xelement As XmlElement
         Dim xelem As XmlElement
-        strDirPath = Server.MapPath("web.config")
+        strConfigPath = Server.MapPath("web.config")
         xmlDoc = New XmlDocument
-        xmlDoc.Load(strDirPath)
+        xmlDoc.Load(strConfigPath)
         xNameList = xmlDoc.DocumentElement.SelectNodes("*")
         For Each xelement In xNameList
             If xelement.Name.ToLower = "appsettings" Then
@@ -74,6 +74,6 @@ Public Class XML_page
                 End If
             End If
         Next
-        xmlDoc.Save(strDirPath)
+        xmlDoc.Save(strConfigPath)
     End Sub
 End Class
