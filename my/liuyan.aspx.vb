@@ -52,13 +52,13 @@ Public Class my_liuyan
 
         Dim fun As New MIRIRIA_FUNCTION
 
-        Dim L_bhz As String
-        '编号者
-        L_bhz = System.Web.HttpUtility.UrlDecode(Request.Cookies("mycount").Item("xingming"))
+        Dim xingming As String
+        '本人姓名：留言板的主人
+        xingming = System.Web.HttpUtility.UrlDecode(Request.Cookies("mycount").Item("xingming"))
         '留言编号
         L_id = Request.QueryString("id")
 
-        L_all.Text = fun.LiuYan_del(L_bhz, CInt(L_id))
+        L_all.Text = fun.LiuYan_del(xingming, CInt(L_id))
 
         fun = Nothing
     End Sub
@@ -70,11 +70,11 @@ Public Class my_liuyan
 
         Dim fun As New MIRIRIA_FUNCTION
 
-        Dim L_bjz As String
-        '被编号者
-        L_bjz = System.Web.HttpUtility.UrlDecode(Request.Cookies("mycount").Item("xingming"))
+        Dim xingming As String
+        '本人姓名：留言板的主人
+        xingming = System.Web.HttpUtility.UrlDecode(Request.Cookies("mycount").Item("xingming"))
 
-        L_all.Text = fun.LiuYan_bind_all(L_bjz)
+        L_all.Text = fun.LiuYan_bind_all(xingming)
 
         fun = Nothing
     End Sub
