@@ -79,7 +79,7 @@ Partial Public Class my_mypic
     '''</remarks>
     Protected ReadOnly Property ApplicationInstance() As Global.System.Web.HttpApplication
         Get
-            Return CType(MyBase.Context.ApplicationInstance, Global.System.Web.HttpApplication)
+            Return MyBase.Context.ApplicationInstance
         End Get
     End Property
 End Class

@@ -15,7 +15,7 @@ Public Class my_mypic
 
     Protected Sub btn_add_Click(sender As Object, e As EventArgs) Handles btn_add.Click
         Dim xingming As String = HttpUtility.UrlDecode(Request.Cookies("mycount")("xingming"))
-        Dim proff As String
+        Dim photoName As String
         Dim tempPath As String
 
         If up.HasFile Then
@@ -34,9 +34,9 @@ Public Class my_mypic
                 If Not (CDbl(fileSize) <= Val(upfilemaxsize)) Then
                     Message.Text = "错误提示：" & xingming & "老师：文件太大(请小于" & upfilemaxsize.ToString() & "M)；您的上传：" & fileSize.ToString() & "M"
                 Else
-                    proff = xingming
-                    proff = proff & fileExtention.ToLower
-                    If String.IsNullOrEmpty(xingming) OrElse proff <> System.IO.Path.GetFileName(proff) Then
+                    photoName = xingming
+                    photoName = photoName & fileExtention.ToLower
+                    If String.IsNullOrEmpty(xingming) OrElse photoName <> System.IO.Path.GetFileName(photoName) Then
                         Message.Text = "错误提示：" & xingming & "老师：文件名不符合要求！"
                         jindu.Visible = False
                     Else
@@ -45,10 +45,10 @@ Public Class my_mypic
                             System.IO.Directory.CreateDirectory(tempPath)
                         End If
 
-                        tempPath = Server.MapPath("..\photo_temp\") + proff
+                        tempPath = Server.MapPath("..\photo_temp\") + photoName
                         up.MoveTo(tempPath, MoveToOptions.Overwrite)
-                        SuoLueTu("..\photo_temp\" & proff, 80, 80, "..\photo_small\" & proff, "other")
-                        SuoLueTu("..\photo_temp\" & proff, 150, 150, "..\photo\" & proff, "other")
+                        SuoLueTu("..\photo_temp\" & photoName, 80, 80, "..\photo_small\" & photoName, "other")
+                        SuoLueTu("..\photo_temp\" & photoName, 150, 150, "..\photo\" & photoName, "other")
                     End If
 
                 End If
