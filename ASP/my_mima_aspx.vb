@@ -22,7 +22,8 @@ Namespace ASP
                 dependencies(1) = "~/my/mima.aspx.vb"
                 dependencies(2) = "~/my/toolbutton.ascx"
                 dependencies(3) = "~/my/toolbutton.ascx.vb"
-                ' A change to any of these four files makes ASP.NET rebuild this page.
+                ' The response is made to depend on these four files, so an output-cached copy of it is
+                ' dropped when one of them changes.
                 __fileDependencies = Me.GetWrappedFileDependencies(dependencies)
                 __initialized = True
             End If
@@ -128,8 +129,8 @@ Namespace ASP
         <System.Diagnostics.DebuggerNonUserCode()> _
         Private Function __BuildControlform1() As System.Web.UI.HtmlControls.HtmlForm
             Dim form As New System.Web.UI.HtmlControls.HtmlForm()
-            ' The field is assigned so that code-behind members such as toolbutton1 refer to this
-            ' same instance.
+            ' The field is assigned so that the code-behind's form1 refers to this same
+            ' instance.
             form1 = form
             form.ID = "form1"
             Dim toolbutton As my_toolbutton_ascx = __BuildControltoolbutton1()
