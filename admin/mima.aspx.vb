@@ -24,7 +24,7 @@ Public Class admin_mima
     '''</summary>
     Protected ReadOnly Property ApplicationInstance() As System.Web.HttpApplication
         Get
-            Return CType(Me.Context.ApplicationInstance, System.Web.HttpApplication)
+            Return Me.Context.ApplicationInstance
         End Get
     End Property
 
