@@ -12,8 +12,8 @@ Partial Class dayin
         Dim my_id As String
         my_id = "start"
         '蓝色系列：ui-lightness 暗红色：redmond 白色系列：start 灰色系列：dot-luv
-        Dim piadd As String
-        piadd = "1024_768" '1024_768 960_24
+        Dim t_style_width As String
+        t_style_width = "1024_768" '1024_768 960_24
         Dim t_muban As String
         t_muban = "0"
         Dim hLink_jq As New HtmlLink()
@@ -24,7 +24,7 @@ Partial Class dayin
         Dim hLink_my As New HtmlLink()
         hLink_my.Attributes.Add("type", "text/css")
         hLink_my.Attributes.Add("rel", "stylesheet")
-        hLink_my.Attributes.Add("href", "css/my/" & piadd & ".css")
+        hLink_my.Attributes.Add("href", "css/my/" & t_style_width & ".css")
         Header.Controls.Add(hLink_my)
         Dim hLink_muban As New HtmlLink()
         hLink_muban.Attributes.Add("type", "text/css")
@@ -49,14 +49,14 @@ Partial Class dayin
     End Sub
 
     Sub bindall()
-        Dim quehuan As Integer
+        Dim shuliang As Integer
         Dim fun As New MIRIRIA_FUNCTION
         ' An absent "num" converts to 0. Non-numeric text throws, and so does a value too large
         ' for Integer.
-        quehuan = Request("num")
+        shuliang = Request("num")
         ' Doubles the requested count, e.g. num=5 passes 10.
-        quehuan = 2 * quehuan
-        l_con.Text = fun.Print_bind_all(quehuan)
+        shuliang = 2 * shuliang
+        l_con.Text = fun.Print_bind_all(shuliang)
         fun = Nothing
     End Sub
 
