@@ -7,8 +7,8 @@ Imports System.Web.UI.WebControls
 
 Namespace ASP
     ''' <summary>
-    ''' Filled once by the first instance in the AppDomain and then shared by every later request
-    ''' for this page.
+    ''' The compiled page for ~/admin/xueqi.aspx. Its shared fields are filled once by the first
+    ''' instance in the AppDomain and then shared by every later request for this page.
     ''' </summary>
     <System.Runtime.CompilerServices.CompilerGlobalScope()>
     Public Class admin_xueqi_aspx

@@ -101,11 +101,11 @@ Public Class admin_xueqi
         Dim tb As TextBox = CType(e.Item.Cells(3).Controls(0), TextBox)
         Dim key_str As String = tb.Text.Trim
         tb = CType(e.Item.Cells(4).Controls(0), TextBox)
-        Dim idx As String = tb.Text
+        Dim zhoushu_str As String = tb.Text
         Dim x As New MIRIRIA_FUNCTION_ADMIN
         ' The new week count is appended to the returned message, so the admin sees the value that
         ' was saved.
-        message.Text = x.XueQi_update(CInt(pid), key_str, CInt(idx)) & idx
+        message.Text = x.XueQi_update(CInt(pid), key_str, CInt(zhoushu_str)) & zhoushu_str
         x = Nothing
         ' Leave edit mode before rebinding. Otherwise the row reappears with edit boxes.
         grid.EditItemIndex = -1
