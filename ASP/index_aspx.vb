@@ -304,8 +304,8 @@ Public Class index_aspx
         writer.Write("                                       " & vbCrLf & "               </div>" & vbCrLf & "            </div>   " & vbCrLf & "    </div>" & vbCrLf & "    <div class=""clearFix footbar leftbox_color"">&nbsp;</div>" & vbCrLf & "    <div class=""ui-state-default"">&nbsp; </div> " & vbCrLf & "       " & vbCrLf & "    ")
         parameterContainer.Controls(11).RenderControl(writer)
         writer.Write(vbCrLf & "    " & vbCrLf & "    <span id=""yincang"" style="" visibility:hidden; clear:both;"">   " & vbCrLf & "          <input id=""num_youxiajiao"" value=")
-        ' Num_youxiajiao goes straight after value= with no quotes added here. Any value
-        ' containing spaces or quotes changes the markup.
+        ' Num_youxiajiao goes straight after value= with no quotes added here. It is an Int32,
+        ' so it writes only digits and a possible minus sign.
         writer.Write(Num_youxiajiao)
         writer.Write(" />" & vbCrLf & "    </span>" & vbCrLf & "</div>    " & vbCrLf & "    ")
     End Sub
