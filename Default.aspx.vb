@@ -38,11 +38,11 @@ Public Class Default2
         End If
     End Sub
     Public Sub LOGIN()
-        Dim kk As String
+        Dim mima As String
         Dim wf As New MIRIRIA_FUNCTION
         Dim t_user_T As String = t_user.Text.Trim
-        kk = t_mm.Text.Trim
-        Dim str_function As String = wf.Login(t_user_T, kk)
+        mima = t_mm.Text.Trim
+        Dim str_function As String = wf.Login(t_user_T, mima)
         L_wrong.Text = str_function
         wf = Nothing
         Show()
@@ -63,8 +63,8 @@ Public Class Default2
     End Sub
     Public Sub SetStylecookies(ByVal xm As String)
         Dim wf As New MIRIRIA_FUNCTION
-        Dim A As String = wf.Tea_Style(xm)
-        Dim rows() As String = A.Split(",")
+        Dim str_style As String = wf.Tea_Style(xm)
+        Dim rows() As String = str_style.Split(",")
         Dim c_js As String = HttpUtility.UrlEncode(rows(0))
         Dim c_width As String = HttpUtility.UrlEncode(rows(1))
         Dim c_css As String = HttpUtility.UrlEncode(rows(2))
