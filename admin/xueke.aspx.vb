@@ -64,12 +64,12 @@ Public Class admin_xueke
         '取得专业的原编号
         Dim yuanid As String = e.Item.Cells(1).Text
         '取得要编辑的专业的新编号
-        Dim id As String = CType(e.Item.Cells(2).Controls(0), TextBox).Text.Trim
+        Dim bianhao As String = CType(e.Item.Cells(2).Controls(0), TextBox).Text.Trim
         '取得要编辑的专业新名称
         Dim mingcheng As String = CType(e.Item.Cells(3).Controls(0), TextBox).Text
 
         Dim myDatabase As New MIRIRIA_FUNCTION_ADMIN
-        message.Text = myDatabase.Subject_update(yuanid, id, mingcheng)
+        message.Text = myDatabase.Subject_update(yuanid, bianhao, mingcheng)
         myDatabase = Nothing
 
         grid.EditItemIndex = -1
