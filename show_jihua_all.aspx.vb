@@ -14,7 +14,7 @@ Partial Public Class show_jihua_all
 
     Protected ReadOnly Property ApplicationInstance() As System.Web.HttpApplication
         Get
-            Return CType(Context.ApplicationInstance, System.Web.HttpApplication)
+            Return Context.ApplicationInstance
         End Get
     End Property
 
@@ -57,14 +57,14 @@ Partial Public Class show_jihua_all
 
         ' Indexes pass straight through as codes: type 0 is plan and 1 is summary; level 0 to 3
         ' follow the order the page fills its level list.
-        Dim myjibie1, myjibie2 As Integer
-        myjibie1 = radio_leibie.SelectedIndex
-        myjibie2 = radio_jibie.SelectedIndex
+        Dim myleibie, myjibie As Integer
+        myleibie = radio_leibie.SelectedIndex
+        myjibie = radio_jibie.SelectedIndex
 
         Dim xueqi As Integer
         ' Throws when the term list is empty, since SelectedValue is then an empty string.
         xueqi = CInt(drop_xueqi.SelectedValue)
-        l_list.Text = jihua.Jihua_Bind_list_all(0, myjibie1, myjibie2, xueqi)
+        l_list.Text = jihua.Jihua_Bind_list_all(0, myleibie, myjibie, xueqi)
 
         jihua = Nothing
     End Sub
@@ -75,8 +75,8 @@ Partial Public Class show_jihua_all
         drop_xueqi.DataSource = c_function.Bind_xueqi_drop()
         drop_xueqi.DataTextField = "说明"
         drop_xueqi.DataValueField = "学期"
-        ' The first bound row becomes the selection, so an empty result from Bind_xueqi_drop
-        ' throws here.
+        ' The first bound row is then selected, so an empty result from Bind_xueqi_drop throws
+        ' at Items(0) below.
         drop_xueqi.DataBind()
         '显示当前学期
         drop_xueqi.Items(0).Selected = True
