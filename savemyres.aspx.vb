@@ -14,7 +14,7 @@ Partial Class savemyres
     Public Sub doFormUploadDisk()
 
         Try
-            Dim strTeacher_XingMing, strWeiYiHaoMa, strSaveFilename As String
+            Dim strBiaoti, strZhangjie, strSaveFilename As String
 
 
             Dim requestfile As Web.HttpPostedFile
@@ -29,70 +29,69 @@ Partial Class savemyres
             arr = Split(strSaveFilename, "\")
 
 
-            Dim strTeacher_Single_Alls, strTeacher_XingMing1, strSingle_Alls, strAlls, strServerDIR, arr4, str_MM_Is_xuanke As String
-            Dim int_MM_ID As Integer
+            Dim strDizhi, strJieguo, strCehao, strServerDIR, strCaozuo, strXueke As String
+            Dim intNianji As Integer
 
-            Dim arr6, arr7, arr8, arr10 As String
-            Dim arr5, file_size As Integer
+            Dim strWeiYiHaoMa, strBanben, strTeacher_XingMing, strSubDir As String
+            Dim intTea_BianHao, intJiti As Integer
 
-            Dim strSavefileNameOrig As String
-            Dim file_type, filename_save As String
+            Dim strLeibie As String
+            Dim strNeirong, strQita As String
 
-            strSavefileNameOrig = System.Web.HttpUtility.UrlDecode(arr(0))
-            strAlls = arr(1)
-            strWeiYiHaoMa = arr(2)
+            strLeibie = System.Web.HttpUtility.UrlDecode(arr(0))
+            strCehao = arr(1)
+            strZhangjie = arr(2)
 
-            strTeacher_XingMing = arr(3)
-            strTeacher_XingMing1 = System.Web.HttpUtility.UrlDecode(arr(4))
-            If Array.IndexOf(New String() {".doc", ".ppt", ".rar", ".zip", ".txt"}, System.IO.Path.GetExtension(strTeacher_XingMing1).ToLower) < 0 Then Throw New ArgumentException("文件格式无效")
-            arr4 = arr(5)
-            arr6 = arr(6)
+            strBiaoti = arr(3)
+            strDizhi = System.Web.HttpUtility.UrlDecode(arr(4))
+            If Array.IndexOf(New String() {".doc", ".ppt", ".rar", ".zip", ".txt"}, System.IO.Path.GetExtension(strDizhi).ToLower) < 0 Then Throw New ArgumentException("文件格式无效")
+            strCaozuo = arr(5)
+            strWeiYiHaoMa = arr(6)
 
-            arr7 = arr(7)
-            arr8 = arr(8)
-            arr5 = CInt(arr(9))
-            str_MM_Is_xuanke = System.Web.HttpUtility.UrlDecode(arr(10))
+            strBanben = arr(7)
+            strTeacher_XingMing = arr(8)
+            intTea_BianHao = CInt(arr(9))
+            strXueke = System.Web.HttpUtility.UrlDecode(arr(10))
 
-            int_MM_ID = CInt(arr(11))
-            arr10 = Server.UrlDecode(arr(12))
-            strServerDIR = PathUnderBase(Server.MapPath("uploadfile"), Server.MapPath("uploadfile") + "/" + arr10)
+            intNianji = CInt(arr(11))
+            strSubDir = Server.UrlDecode(arr(12))
+            strServerDIR = PathUnderBase(Server.MapPath("uploadfile"), Server.MapPath("uploadfile") + "/" + strSubDir)
 
-            file_size = CInt(arr(13))
+            intJiti = CInt(arr(13))
 
-            file_type = "w"
-            filename_save = "w"
-
-            strTeacher_Single_Alls = arr8
+            strNeirong = "w"
+            strQita = "w"
 
 
-            If arr4 = "ADD" Then
+
+            If strCaozuo = "ADD" Then
 
                 If Not System.IO.Directory.Exists(strServerDIR) Then
                     System.IO.Directory.CreateDirectory(strServerDIR)
                 End If
 
-                strSingle_Alls = Add_info(arr6, int_MM_ID, strSavefileNameOrig, str_MM_Is_xuanke, strTeacher_XingMing, file_type, arr7, strAlls, strWeiYiHaoMa, strTeacher_Single_Alls, strTeacher_XingMing1, file_size, filename_save, arr8, arr5)
+                strJieguo = Add_info(strWeiYiHaoMa, intNianji, strLeibie, strXueke, strBiaoti, strNeirong, strBanben, strCehao, strZhangjie, strTeacher_XingMing, strDizhi, intJiti, strQita, strTeacher_XingMing, intTea_BianHao)
 
-                If strSingle_Alls = "<font color=blue>信息更新正确！</font>" Then
-                    strSingle_Alls = "正确：更新添加信息！"
+                If strJieguo = "<font color=blue>信息更新正确！</font>" Then
+                    strJieguo = "正确：更新添加信息！"
                 Else
-                    strSingle_Alls = "错误：更新添加信息！"
+                    strJieguo = "错误：更新添加信息！"
                 End If
 
             Else
 
-                strSingle_Alls = Update_info(arr6, arr8)
+                strJieguo = Update_info(strWeiYiHaoMa, strTeacher_XingMing)
 
             End If
 
             Dim serverDIR As String
 
             serverDIR = Server.MapPath("uploadfile")
-            serverDIR = PathUnderBase(serverDIR, serverDIR + "\" + strTeacher_XingMing1)
+            serverDIR = PathUnderBase(serverDIR, serverDIR + "\" + strDizhi)
 
             requestfile.SaveAs(serverDIR)
 
-            Call Response.Write("成功保存文件[" & System.Web.HttpUtility.HtmlEncode(strTeacher_XingMing) & "]！" & strSingle_Alls)
+            Call Response.Write("成功保存文件[" & System.Web.HttpUtility.HtmlEncode(strBiaoti) & "]！" & strJieguo)
 
         Catch ex As Exception
             Call Response.Write("错误：无法保存文件" & ex.Message)
@@ -104,13 +103,13 @@ Partial Class savemyres
     Public Function Add_info(ByVal WeiYiHaoMa As String, ByVal nianji As Int32, ByVal leibie As String, ByVal xueke As String, ByVal biaoti As String, ByVal neirong As String, ByVal banben As String, ByVal cehao As String, ByVal zhangjie As String, ByVal zuozhe As String, ByVal dizhi As String, ByVal jiti As Integer, ByVal qita As String, ByVal Tea_XingMing As String, ByVal Tea_BianHao As Integer) As String
 
         Dim MIRIRIA_Resource As New MIRIRIA_FUNCTION
-        Dim bcx_xueqi As Integer
-        bcx_xueqi = MIRIRIA_Resource.Bind_xueqi_asinteger()
+        Dim xueqi As Integer
+        xueqi = MIRIRIA_Resource.Bind_xueqi_asinteger()
 
         Dim zhouci1 As Integer
         zhouci1 = MIRIRIA_Resource.Bind_zhouci_nowweek
 
-        Add_info = MIRIRIA_Resource.Res_add(WeiYiHaoMa, bcx_xueqi, nianji, leibie, xueke, biaoti, neirong, banben, cehao, zhangjie, zhouci1, zuozhe, dizhi, jiti, qita, Tea_XingMing, Tea_BianHao)
+        Add_info = MIRIRIA_Resource.Res_add(WeiYiHaoMa, xueqi, nianji, leibie, xueke, biaoti, neirong, banben, cehao, zhangjie, zhouci1, zuozhe, dizhi, jiti, qita, Tea_XingMing, Tea_BianHao)
         MIRIRIA_Resource = Nothing
 
     End Function
