@@ -30,9 +30,9 @@ Partial Public Class login '登录
     '以下是增加的函数
     Public Sub SetStylecookies(ByVal xm As String)
         Dim css_js, css_width, css_my As String
-        Dim wClassB As New MIRIRIA_FUNCTION
+        Dim fun As New MIRIRIA_FUNCTION
         Dim backMessage As String
-        backMessage = wClassB.Tea_Style(xm)
+        backMessage = fun.Tea_Style(xm)
         Dim vArr() As String = backMessage.Split(CChar(","))
         css_js = System.Web.HttpUtility.UrlEncode(vArr(0))
         css_width = System.Web.HttpUtility.UrlEncode(vArr(1))
@@ -41,7 +41,7 @@ Partial Public Class login '登录
         Response.Cookies("mystyle")("Css_js") = css_js
         Response.Cookies("mystyle")("Css_width") = css_width
         Response.Cookies("mystyle")("Css_my") = css_my
-        wClassB = Nothing
+        fun = Nothing
     End Sub
 
     Public Sub Show()
