@@ -34,8 +34,8 @@ Partial Class show_link_index
         Dim Css_js As String = HttpUtility.UrlDecode(Request.Cookies("mystyle")("Css_js"))
         Dim Css_my As String
         Dim Css_width As String = HttpUtility.UrlDecode(Request.Cookies("mystyle")("Css_width"))
-        ' A missing subkey decodes to Nothing and joins as empty text, so the path becomes, for
-        ' example, "css/my/.css".
+        ' A missing subkey decodes to Nothing and joins as empty text, so the path becomes
+        ' "css/muban//css.css".
         Css_my = HttpUtility.UrlDecode(Request.Cookies("mystyle")("Css_my"))
 
         '生成所有的css链接 
