@@ -7,8 +7,7 @@ Friend Class FastObjectFactory_app_web_tongzhi_aspx_428b1c8b
     End Sub
 
     Public Shared Function Create_ASP_my_tongzhi_aspx() As Object
-        Dim o As Object = New Global.ASP.my_tongzhi_aspx()
-        Return o
+        Return New Global.ASP.my_tongzhi_aspx()
     End Function
 End Class
 End Namespace

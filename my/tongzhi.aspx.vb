@@ -31,29 +31,29 @@ Public Class guanli_tongzhi
     '''</summary>
     Protected ReadOnly Property ApplicationInstance() As Global.System.Web.HttpApplication
         Get
-            Return CType(Me.Context.ApplicationInstance, Global.System.Web.HttpApplication)
+            Return Me.Context.ApplicationInstance
         End Get
     End Property
 
     Protected Sub btn_add_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btn_add.Click
         '定义变量
         Dim savefilename As String
-        Dim savepath, filesize, filename, filepath, filesize2 As String
-        Dim filemm As Integer
+        Dim savepath, maxfilesize, filename, fileext, filesize As String
+        Dim jinji As Integer
         Dim mycount As String '作者
-        Dim myid As Integer
+        Dim nianji As Integer
         Dim fjmark As String
 
 
         mycount = System.Web.HttpUtility.UrlDecode(Request.Cookies("mycount").Item("xingming"))
-        myid = Request.Cookies("mycount").Item("nianji")
+        nianji = Request.Cookies("mycount").Item("nianji")
 
         savefilename = "wu"
         fjmark = "wu"
         If ch_jinji.Checked = True Then
-            filemm = 1
+            jinji = 1
         Else
-            filemm = 0
+            jinji = 0
         End If
         Dim T_title As String '主题
         Dim T_content As String  '内容
@@ -74,11 +74,11 @@ Public Class guanli_tongzhi
         Else
             '输入主题或消息,然后提交按钮事件
             If up.HasFile Then
-                filesize = System.Configuration.ConfigurationManager.AppSettings("upfilemaxsize")
+                maxfilesize = System.Configuration.ConfigurationManager.AppSettings("upfilemaxsize")
                 filename = up.FileName
-                filesize2 = Math.Round(up.ContentLength / 1024000, 2)
-                filepath = Path.GetExtension(filename).ToLower
-                If Not (filepath = ".doc" Or filepath = ".ppt" Or filepath = ".rar" Or filepath = ".zip" Or filepath = ".txt") Then
+                filesize = Math.Round(up.ContentLength / 1024000, 2)
+                fileext = Path.GetExtension(filename).ToLower
+                If Not (fileext = ".doc" Or fileext = ".ppt" Or fileext = ".rar" Or fileext = ".zip" Or fileext = ".txt") Then
                     Message.Text = "错误提示：" & mycount & "老师：上传文件不符合格式要求，参考下面提示信息！"
                     Message.Text += "<br/>Word文件[.doc]<br />演示文稿[.PPT]<br />压缩文件[.rar或.zip]<br />记事本文件[.txt]"
                     jindu.Visible = False
@@ -88,7 +88,7 @@ Public Class guanli_tongzhi
                     jindu.Visible = True
                 End If
                 savefilename = String.Concat(Now.Year.ToString, Now.Month.ToString, Now.Day.ToString, Now.Hour.ToString, Now.Minute.ToString, Now.Second.ToString, Now.Millisecond.ToString)
-                savefilename += filepath
+                savefilename += fileext
                 savepath = Server.MapPath("../upload/tongzhi/")
                 If Directory.Exists(savepath) = False Then
                     Directory.CreateDirectory(savepath)
@@ -102,7 +102,7 @@ Public Class guanli_tongzhi
 
             '数据库插入...
             Dim miriria_func As New MIRIRIA_FUNCTION
-            Message.Text = miriria_func.TongZhi_insert(T_title, T_content, mycount, myid, savefilename, filemm, fjmark)
+            Message.Text = miriria_func.TongZhi_insert(T_title, T_content, mycount, nianji, savefilename, jinji, fjmark)
             Call BindList()
             miriria_func = Nothing
         End If
