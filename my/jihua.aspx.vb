@@ -8,9 +8,9 @@ Partial Public Class my_jihua
 
     Protected Sub btn_add_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btn_add.Click
         Dim filename As String
-        Dim ftztxt As String
+        Dim filepath As String
         Dim upfilezhuangtai As String
-        Dim fileContentType As String
+        Dim fileExtension As String
         Dim Ofilename As String
         Dim filesize As String
         Dim my As String = HttpUtility.UrlDecode(Request.Cookies("mycount")("xingming"))
@@ -43,8 +43,8 @@ Partial Public Class my_jihua
             tmpsize = System.Configuration.ConfigurationManager.AppSettings("upfilemaxsize")
             Ofilename = up.FileName
             filesize = Math.Round((up.ContentLength / 1024000), 3)
-            fileContentType = System.IO.Path.GetExtension(Ofilename).ToLower
-            If fileContentType <> ".doc" And fileContentType <> ".ppt" And fileContentType <> ".rar" And fileContentType <> ".zip" And fileContentType <> ".txt" Then
+            fileExtension = System.IO.Path.GetExtension(Ofilename).ToLower
+            If fileExtension <> ".doc" And fileExtension <> ".ppt" And fileExtension <> ".rar" And fileExtension <> ".zip" And fileExtension <> ".txt" Then
                 Message.Text = "错误提示：" & my & "老师：上传文件不符合格式要求，参考下面提示信息！"
                 Message.Text += "<br/>Word文件[.doc]<br />演示文稿[.PPT]<br />压缩文件[.rar或.zip]<br />记事本文件[.txt]"
                 jindu.Visible = False
@@ -62,27 +62,27 @@ Partial Public Class my_jihua
             uname(5) = Now.Second.ToString
             uname(6) = Now.Millisecond.ToString
             filename = String.Concat(uname)
-            filename += fileContentType
-            ftztxt = Server.MapPath("../upload/jihua/")
-            If Not IO.Directory.Exists(ftztxt) Then
-                IO.Directory.CreateDirectory(ftztxt)
+            filename += fileExtension
+            filepath = Server.MapPath("../upload/jihua/")
+            If Not IO.Directory.Exists(filepath) Then
+                IO.Directory.CreateDirectory(filepath)
             End If
-            ftztxt = Server.MapPath("../upload/jihua/") & filename
+            filepath = Server.MapPath("../upload/jihua/") & filename
 
-            up.MoveTo(ftztxt, Brettle.Web.NeatUpload.MoveToOptions.Overwrite) ' 系统上传文件到指定文件 并覆盖
+            up.MoveTo(filepath, Brettle.Web.NeatUpload.MoveToOptions.Overwrite) ' 系统上传文件到指定文件 并覆盖
         Else
             jindu.Visible = False
         End If
 
-        Dim NeatUploadExample As MIRIRIA_FUNCTION = New MIRIRIA_FUNCTION
+        Dim fun As MIRIRIA_FUNCTION = New MIRIRIA_FUNCTION
 
-        If NeatUploadExample.Bind_zhoudi_shifouzidong() Then
-            myzhouci = NeatUploadExample.Bind_zhouci_nowweek()
+        If fun.Bind_zhoudi_shifouzidong() Then
+            myzhouci = fun.Bind_zhouci_nowweek()
         Else
             myzhouci = r_zhouci.SelectedValue
 
         End If
-        Dim myxueqi As Integer = NeatUploadExample.Bind_xueqi_asinteger()
+        Dim myxueqi As Integer = fun.Bind_xueqi_asinteger()
         Dim jibie As Integer
 
         If chk_grade.Checked = True Then
@@ -91,21 +91,21 @@ Partial Public Class my_jihua
             jibie = 0
         End If
         myleixing = radio_leixing.SelectedIndex  '记录计划与总结
-        Message.Text = NeatUploadExample.JiHua_insert(str_biaoti, str_neirong, my, myjibie, myxueqi, myzhouci, filename, jibie, myleixing, upfilezhuangtai)
+        Message.Text = fun.JiHua_insert(str_biaoti, str_neirong, my, myjibie, myxueqi, myzhouci, filename, jibie, myleixing, upfilezhuangtai)
         BindList()
 
-        NeatUploadExample = Nothing
+        fun = Nothing
     End Sub
 
     Sub BindList()
-        Dim NeatUploadExample As MIRIRIA_FUNCTION = New MIRIRIA_FUNCTION
+        Dim fun As MIRIRIA_FUNCTION = New MIRIRIA_FUNCTION
         Dim my As String = HttpUtility.UrlDecode(Request.Cookies("mycount")("xingming"))
-        l_list.Text = NeatUploadExample.JiHua_Bind_By_xingming(my)
-        NeatUploadExample = Nothing
+        l_list.Text = fun.JiHua_Bind_By_xingming(my)
+        fun = Nothing
     End Sub
 
     Sub delList(ByVal id As Integer)    '删除记录
-        Dim NeatUploadExample As MIRIRIA_FUNCTION = New MIRIRIA_FUNCTION
+        Dim fun As MIRIRIA_FUNCTION = New MIRIRIA_FUNCTION
         Dim my As String = HttpUtility.UrlDecode(Request.Cookies("mycount")("xingming"))
         '只删除本人发布的计划总结及其文件
         Dim cn As New OleDb.OleDbConnection(System.Configuration.ConfigurationManager.AppSettings("ConnString") & Server.MapPath(System.Configuration.ConfigurationManager.AppSettings("CON_MAIN")))
@@ -113,33 +113,33 @@ Partial Public Class my_jihua
         com.Parameters.AddWithValue("?", id) : com.Parameters.AddWithValue("?", my.Trim()) : com.Parameters.AddWithValue("?", Request.QueryString("fname"))
         cn.Open() : Dim mine As Integer = com.ExecuteScalar() : cn.Close()
         If mine = 0 Then Exit Sub
-        l_list.Text = NeatUploadExample.JiHua_delete(id)
+        l_list.Text = fun.JiHua_delete(id)
         Dim temp As String
         temp = Request.QueryString("fname")
-        Dim ftztxt As String = Server.MapPath("../upload/jihua/") & IO.Path.GetFileName(temp)
+        Dim filepath As String = Server.MapPath("../upload/jihua/") & IO.Path.GetFileName(temp)
         Try
-            IO.File.Delete(ftztxt)
+            IO.File.Delete(filepath)
         Catch ex As Exception
         End Try
 
-        NeatUploadExample = Nothing
+        fun = Nothing
     End Sub
 
     Protected Sub Page_Init(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Init
-        Dim NeatUploadExample As MIRIRIA_FUNCTION = New MIRIRIA_FUNCTION
-        If NeatUploadExample.Bind_zhoudi_shifouzidong() Then
+        Dim fun As MIRIRIA_FUNCTION = New MIRIRIA_FUNCTION
+        If fun.Bind_zhoudi_shifouzidong() Then
 
         Else
             Dim s As Integer
             Dim m As Integer
-            m = NeatUploadExample.Bind_Zong_zhoushu()
+            m = fun.Bind_Zong_zhoushu()
             For s = 1 To m
                 r_zhouci.Items.Add(New ListItem("第" & s.ToString & "周", s))
             Next
             r_zhouci.Items(0).Selected = True
         End If
 
-        NeatUploadExample = Nothing
+        fun = Nothing
     End Sub
 
 
