@@ -10,8 +10,8 @@ Partial Class admin_init
     Implements System.Web.SessionState.IRequiresSessionState
 
     ''' <summary>
-    ''' Shadows the base Profile. CType throws InvalidCastException if the configured profile is not
-    ''' a DefaultProfile.
+    ''' The profile typed as DefaultProfile (Page itself has no Profile). CType throws
+    ''' InvalidCastException if the configured profile is not a DefaultProfile.
     ''' </summary>
     Protected Overloads ReadOnly Property Profile() As System.Web.Profile.DefaultProfile
         Get
