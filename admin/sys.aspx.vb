@@ -76,22 +76,22 @@ Public Class admin_sys
             xmldoc.XmlResolver = Nothing
             xmldoc.Load(webconfigurl)
             Dim xn As System.Xml.XmlNode
-            Dim x0 As System.Xml.XmlElement
-            Dim x1 As System.Xml.XmlNodeList
-            x1 = xmldoc.DocumentElement.SelectNodes("*")
-            For Each xn In x1
-                x0 = xn
-                If x0.Name.ToLower = "appsettings" Then
-                    Dim M_node As XmlNodeList = x0.SelectNodes("add")
+            Dim section As System.Xml.XmlElement
+            Dim sectionNodes As System.Xml.XmlNodeList
+            sectionNodes = xmldoc.DocumentElement.SelectNodes("*")
+            For Each xn In sectionNodes
+                section = xn
+                If section.Name.ToLower = "appsettings" Then
+                    Dim M_node As XmlNodeList = section.SelectNodes("add")
                     If M_node.Count > 0 Then
                         For Each x In M_node
-                            Dim x1x As XmlElement
-                            x1x = x
+                            Dim addElement As XmlElement
+                            addElement = x
                             ' The key match is case-sensitive and must be exact.
-                            If x1x.Attributes("key").InnerXml = ming Then
+                            If addElement.Attributes("key").InnerXml = ming Then
                                 ' Only the first entry with this key is changed. Exit For leaves
                                 ' just the inner loop.
-                                x1x.Attributes("value").Value = zhi : Exit For
+                                addElement.Attributes("value").Value = zhi : Exit For
                             End If
                         Next
                     End If
@@ -117,21 +117,21 @@ Public Class admin_sys
             xmldoc.XmlResolver = Nothing
             xmldoc.Load(webconfigurl)
             Dim xn As System.Xml.XmlNode
-            Dim x0 As System.Xml.XmlElement
-            Dim x1 As System.Xml.XmlNodeList
+            Dim section As System.Xml.XmlElement
+            Dim sectionNodes As System.Xml.XmlNodeList
             ' Stays empty when no entry has the key, so the box shows blank.
             Dim value As String = ""
-            x1 = xmldoc.DocumentElement.SelectNodes("*")
-            For Each xn In x1
-                x0 = xn
-                If x0.Name.ToLower = "appsettings" Then
-                    Dim M_node As XmlNodeList = x0.SelectNodes("add")
+            sectionNodes = xmldoc.DocumentElement.SelectNodes("*")
+            For Each xn In sectionNodes
+                section = xn
+                If section.Name.ToLower = "appsettings" Then
+                    Dim M_node As XmlNodeList = section.SelectNodes("add")
                     If M_node.Count > 0 Then
                         For Each x In M_node
-                            Dim x1x As XmlElement
-                            x1x = x
-                            If x1x.Attributes("key").InnerXml = ming Then
-                                value = x1x.Attributes("value").Value : Exit For
+                            Dim addElement As XmlElement
+                            addElement = x
+                            If addElement.Attributes("key").InnerXml = ming Then
+                                value = addElement.Attributes("value").Value : Exit For
                             End If
                         Next
                     End If
