@@ -124,7 +124,7 @@ Public Class show_myres
 
                 t_filename_save = t_file_New & t_file_name
 
-                t_isjiti = CInt(0) '不是集体备课
+                t_isjiti = 0 '不是集体备课
                 nowwork = NowUser & "老师正在浏览：" & tea & "老师的" & t_type & "中的文件：《" & t_title & "》"
                 t_file_open_newurl = "show_myres.aspx?id=" & t_resid
                 t_file_open_newurl = t_file_open_newurl & "&biaoti=" & t_title
