@@ -48,8 +48,7 @@ Namespace ASP
 
         <DebuggerNonUserCode()>
         Private Function __BuildControl__control3() As HtmlTitle
-            Dim titleControl As New HtmlTitle()
-            Return titleControl
+            Return New HtmlTitle()
         End Function
 
         <DebuggerNonUserCode()>
@@ -78,10 +77,9 @@ Namespace ASP
         Private Function __BuildControltoolbutton1() As my_toolbutton_ascx
             Dim toolButton As New my_toolbutton_ascx()
             toolbutton1 = toolButton
-            ' The control is bound to the page before its ID is set, as every control in the tree
-            ' must be before it is added.
-            CType(toolButton, UserControl).InitializeAsUserControl(Me.Page)
-            CType(toolButton, Control).ID = "toolbutton1"
+            ' The user control is bound to the page before its ID is set.
+            toolButton.InitializeAsUserControl(Me.Page)
+            toolButton.ID = "toolbutton1"
             Return toolButton
         End Function
 
@@ -133,10 +131,10 @@ Namespace ASP
         Private Function __BuildControlup() As InputFile
             Dim fileInput As New InputFile()
             up = fileInput
-            CType(fileInput, Control).ApplyStyleSheetSkin(Me)
-            CType(fileInput, Control).ID = "up"
-            CType(fileInput, WebControl).CssClass = "btn"
-            CType(fileInput, WebControl).Width = New Unit(300.0, UnitType.Pixel)
+            fileInput.ApplyStyleSheetSkin(Me)
+            fileInput.ID = "up"
+            fileInput.CssClass = "btn"
+            fileInput.Width = New Unit(300.0, UnitType.Pixel)
             Return fileInput
         End Function
 
@@ -181,16 +179,16 @@ Namespace ASP
 
         <DebuggerNonUserCode()>
         Private Function __BuildControlr_zhouci() As RadioButtonList
-            Dim topicList As New RadioButtonList()
-            r_zhouci = topicList
-            topicList.ApplyStyleSheetSkin(Me)
-            topicList.ID = "r_zhouci"
-            topicList.RepeatDirection = RepeatDirection.Horizontal
-            topicList.Height = New Unit(30.0, UnitType.Pixel)
+            Dim weekList As New RadioButtonList()
+            r_zhouci = weekList
+            weekList.ApplyStyleSheetSkin(Me)
+            weekList.ID = "r_zhouci"
+            weekList.RepeatDirection = RepeatDirection.Horizontal
+            weekList.Height = New Unit(30.0, UnitType.Pixel)
             ' No items are created here. Whatever fills the list is laid out ten per row, so 23
-            ' topics make three rows.
-            topicList.RepeatColumns = 10
-            Return topicList
+            ' weeks make three rows.
+            weekList.RepeatColumns = 10
+            Return weekList
         End Function
 
         <DebuggerNonUserCode()>
@@ -220,15 +218,15 @@ Namespace ASP
         Private Function __BuildControljindu() As ProgressBar
             Dim progress As New ProgressBar()
             jindu = progress
-            CType(progress, Control).ApplyStyleSheetSkin(Me)
-            CType(progress, Control).ID = "jindu"
+            progress.ApplyStyleSheetSkin(Me)
+            progress.ID = "jindu"
             ' Inline puts the progress display inside this page rather than in a separate window.
             progress.Inline = True
-            CType(progress, WebControl).Width = New Unit(600.0, UnitType.Pixel)
-            CType(progress, WebControl).Height = New Unit(50.0, UnitType.Pixel)
-            CType(progress, WebControl).Font.Size = New FontUnit(New Unit(8.0, UnitType.Point))
+            progress.Width = New Unit(600.0, UnitType.Pixel)
+            progress.Height = New Unit(50.0, UnitType.Pixel)
+            progress.Font.Size = New FontUnit(New Unit(8.0, UnitType.Point))
             ' Hidden at first. It renders nothing until code makes it visible.
-            CType(progress, Control).Visible = False
+            progress.Visible = False
             Return progress
         End Function
 
@@ -258,7 +256,7 @@ Namespace ASP
             Dim typeList As RadioButtonList
             Dim titleBox As TextBox
             Dim fileInput As InputFile
-            Dim leadList, topicList As RadioButtonList
+            Dim leadList, weekList As RadioButtonList
             Dim addButton As Button
             Dim messageLabel As Label
             Dim parser As IParserAccessor = htmlForm
@@ -284,8 +282,8 @@ Namespace ASP
             leadList = __BuildControlr_jiti()
             parser.AddParsedSubObject(leadList)
             parser.AddParsedSubObject(New LiteralControl(vbCrLf & "           <br />" & vbCrLf & "            "))
-            topicList = __BuildControlr_zhouci()
-            parser.AddParsedSubObject(topicList)
+            weekList = __BuildControlr_zhouci()
+            parser.AddParsedSubObject(weekList)
             parser.AddParsedSubObject(New LiteralControl(vbCrLf & "            <br />" & vbCrLf & "            "))
             addButton = __BuildControlbtn_add()
             parser.AddParsedSubObject(addButton)

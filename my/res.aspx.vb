@@ -53,17 +53,17 @@ Partial Class my_res
     End Sub
 
     Protected Sub btn_add_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btn_add.Click
-        Dim QQ As New MIRIRIA_TEA
+        Dim teacher As New MIRIRIA_TEA
         Dim my As New MIRIRIA_FUNCTION
         Dim miyao, biaoti, wenjian, filepath As String
         Dim jiansuo, shiyong, shenhe1, houzhui, daxiao As String
         Dim teaxingming, zuozhe, xueke, lanmu As String
         Dim teabianhao As Integer
         '获取此老师当前信息，生成密钥
-        teaxingming = QQ.XingMing
-        teabianhao = QQ.BianHao
+        teaxingming = teacher.XingMing
+        teabianhao = teacher.BianHao
         zuozhe = teaxingming
-        xueke = QQ.XueKe
+        xueke = teacher.XueKe
         lanmu = radio_type.SelectedValue
         miyao = System.DateTime.Now.Year.ToString & System.DateTime.Now.Month.ToString & System.DateTime.Now.Day.ToString & System.DateTime.Now.Hour.ToString & System.DateTime.Now.Minute.ToString & System.DateTime.Now.Second.ToString & System.DateTime.Now.Millisecond.ToString
 
@@ -79,7 +79,7 @@ Partial Class my_res
         Dim xueqi, jiti, nianji, zhouci As Integer
         xueqi = my.Bind_xueqi_asinteger
         jiti = r_jiti.SelectedValue
-        nianji = QQ.NianJi
+        nianji = teacher.NianJi
         If my.Bind_zhoudi_shifouzidong = True Then
             zhouci = my.Bind_zhouci_nowweek
         Else
@@ -135,7 +135,7 @@ Partial Class my_res
         Dim dizhi As String
         dizhi = System.DateTime.Now.Year.ToString & "/" & System.DateTime.Now.Month.ToString & "/" & wenjian
         Message.Text = my.Res_add(miyao, xueqi, nianji, lanmu, xueke, biaoti, jiansuo, shiyong, shenhe1, houzhui, zhouci, zuozhe, dizhi, jiti, daxiao, teaxingming, teabianhao)
-        QQ = Nothing
+        teacher = Nothing
         my = Nothing
     End Sub
 End Class
