@@ -36,8 +36,7 @@ Namespace ASP
 
         <DebuggerNonUserCode()> _
         Private Function BuildControlTitle() As HtmlTitle
-            Dim title As New HtmlTitle()
-            Return title
+            Return New HtmlTitle()
         End Function
 
         <DebuggerNonUserCode()> _
