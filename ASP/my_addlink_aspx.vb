@@ -34,8 +34,7 @@ Namespace ASP
 
         <DebuggerNonUserCode()> _
         Private Function __BuildControl__control3() As HtmlTitle
-            Dim title As New HtmlTitle()
-            Return title
+            Return New HtmlTitle()
         End Function
 
         <DebuggerNonUserCode()> _
@@ -64,8 +63,8 @@ Namespace ASP
         Private Function __BuildControltoolbutton1() As my_toolbutton_ascx
             Dim ctrl As New my_toolbutton_ascx()
             toolbutton1 = ctrl
-            CType(ctrl, UserControl).InitializeAsUserControl(Me.Page)
-            CType(ctrl, Control).ID = "toolbutton1"
+            ctrl.InitializeAsUserControl(Me.Page)
+            ctrl.ID = "toolbutton1"
             Return ctrl
         End Function
 
