@@ -16,12 +16,12 @@ Partial Class tea_samesubject
         Dim js1 As String = HttpUtility.UrlDecode(Request.Cookies("mystyle")("Css_js"))
         Dim width1 As String = HttpUtility.UrlDecode(Request.Cookies("mystyle")("Css_width"))
         Dim css_my As String = HttpUtility.UrlDecode(Request.Cookies("mystyle")("Css_my"))
-        '增加jeui框架
-        Dim jeui As New HtmlLink
-        jeui.Attributes.Add("type", "text/css")
-        jeui.Attributes.Add("rel", "stylesheet")
-        jeui.Attributes.Add("href", "css/jq/" + js1 + "/custom.css")
-        Header.Controls.Add(jeui)
+        '增加jQuery UI框架
+        Dim jqui As New HtmlLink
+        jqui.Attributes.Add("type", "text/css")
+        jqui.Attributes.Add("rel", "stylesheet")
+        jqui.Attributes.Add("href", "css/jq/" + js1 + "/custom.css")
+        Header.Controls.Add(jqui)
 
         '增加宽度样式
         Dim mystyle As New HtmlLink
