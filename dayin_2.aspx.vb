@@ -10,9 +10,9 @@ Partial Public Class dayin_2
     ''' </summary>
     Public Sub MyCss()
         Dim csspath = "start"
-        Dim gname As String
-        Dim gdk = "1024_768"
-        gname = "0"
+        Dim t_muban As String
+        Dim t_style_width = "1024_768"
+        t_muban = "0"
 
         Dim jq1 As New HtmlLink
         jq1.Attributes.Add("type", "text/css")
@@ -23,13 +23,13 @@ Partial Public Class dayin_2
         Dim my1 As New HtmlLink
         my1.Attributes.Add("type", "text/css")
         my1.Attributes.Add("rel", "stylesheet")
-        my1.Attributes.Add("href", "css/my/" & gdk & ".css")
+        my1.Attributes.Add("href", "css/my/" & t_style_width & ".css")
         Header.Controls.Add(my1)
 
         Dim gg1 As New HtmlLink
         gg1.Attributes.Add("type", "text/css")
         gg1.Attributes.Add("rel", "stylesheet")
-        gg1.Attributes.Add("href", "css/muban/" & gname & "/css.css")
+        gg1.Attributes.Add("href", "css/muban/" & t_muban & "/css.css")
         Header.Controls.Add(gg1)
     End Sub
 #End Region
