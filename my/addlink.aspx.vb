@@ -18,7 +18,7 @@ Partial Public Class my_addlink
         Dim miriria As New MIRIRIA_FUNCTION
         Dim xingming As String = System.Web.HttpUtility.UrlDecode(Request.Cookies("mycount")("xingming"))
         Dim xueke As String = System.Web.HttpUtility.UrlDecode(Request.Cookies("mycount")("xueke"))
-        Dim university As String = "miriria"
+        Dim qita As String = "miriria"
 
 
         Dim title As String = T_title.Text.Trim
@@ -26,9 +26,9 @@ Partial Public Class my_addlink
         If title.Length < 2 Or link.Length < 2 Or Not Page.IsValid Then
             message.Text = "请检查标题或地址是否正确！"
         Else
-            message.Text = miriria.Link_insert_geren(xingming, title, link, xueke, xingming, university)
+            message.Text = miriria.Link_insert_geren(xingming, title, link, xueke, xingming, qita)
             If ch_all.Checked Then
-                message.Text += miriria.Link_insert(title, link, xueke, xingming, university)
+                message.Text += miriria.Link_insert(title, link, xueke, xingming, qita)
             End If
             BindMylink()
             miriria = Nothing
