@@ -955,17 +955,17 @@ Public Class MIRIRIA_FUNCTION
         Dim resMysql As New MIRIRIA_SQL
         Dim jieguo As String = ""
         Try
-            Dim shuju_liulan As String
-            Dim liulan1 As String
-            shuju_liulan = "update res set 推荐=推荐+" & shuzhi.ToString
-            shuju_liulan = shuju_liulan & "  where trim(号码)='" & SqlText(WeiYiHaoMa) & "'"
-            liulan1 = resMysql.Com_ExecuteNoquery_String(STR_CON_TEA & Tea_XingMing & ".mdb", shuju_liulan)
+            Dim shuju_tuijian As String
+            Dim tuijian1 As String
+            shuju_tuijian = "update res set 推荐=推荐+" & shuzhi.ToString
+            shuju_tuijian = shuju_tuijian & "  where trim(号码)='" & SqlText(WeiYiHaoMa) & "'"
+            tuijian1 = resMysql.Com_ExecuteNoquery_String(STR_CON_TEA & Tea_XingMing & ".mdb", shuju_tuijian)
             Dim temp_xQ As Integer
             temp_xQ = Bind_xueqi_asinteger()
 
-            shuju_liulan = "update temp_top_" & temp_xQ.ToString & " set 推荐=推荐+" & shuzhi.ToString
-            shuju_liulan = shuju_liulan & "  where trim(号码)='" & SqlText(WeiYiHaoMa) & "'"
-            liulan1 = resMysql.Com_ExecuteNoquery_String(STR_CON_MAIN, shuju_liulan)
+            shuju_tuijian = "update temp_top_" & temp_xQ.ToString & " set 推荐=推荐+" & shuzhi.ToString
+            shuju_tuijian = shuju_tuijian & "  where trim(号码)='" & SqlText(WeiYiHaoMa) & "'"
+            tuijian1 = resMysql.Com_ExecuteNoquery_String(STR_CON_MAIN, shuju_tuijian)
 
 
             Dim str As String
@@ -1856,7 +1856,7 @@ Public Class MIRIRIA_FUNCTION
     '--------------------------------计划总结
     Public Function JiHua_Bind_By_Geren_show(ByVal XingMing As String, ByVal XueQi As Integer, ByVal nianji As Integer) As String
         Dim i, k As Integer
-        Dim leibie As Integer
+        Dim jibie As Integer
         Dim zzbind As New MIRIRIA_SQL
         Dim Tem As String
         Dim zz As New DataTable
@@ -1873,8 +1873,8 @@ Public Class MIRIRIA_FUNCTION
                 Tem = Tem + "<b><a href=show_jihua.aspx?id=" + Convert.ToString(zz.Rows(i).Item("id")) + ">"
                 Tem = Tem + Left(Trim(zz.Rows(i).Item("标题")), 15) + "</b>"
                 Tem = Tem + "<br>"
-                leibie = zz.Rows(i).Item("级别")
-                Select Case leibie
+                jibie = zz.Rows(i).Item("级别")
+                Select Case jibie
                     Case 1
                         Tem = Tem + "[教研组-"
                     Case 2
