@@ -225,7 +225,7 @@ Public Class ResourceRankingPage
             If drop_zhouci.SelectedValue <> 0 Then
 
 
-                lanmu += "<div class=""tex_6"">" + allLanmu.Rows(shuliang)("名称") + "数排行榜[第" + drop_zhouci.SelectedValue.ToString() + "周]</div>"
+                lanmu += "<div class=""tex_6"">" + allLanmu.Rows(shuliang)("名称") + "数排行榜[第" + drop_zhouci.SelectedValue + "周]</div>"
 
             Else
                 lanmu += "<div class=""tex_6"">" + allLanmu.Rows(shuliang)("名称") + "总数排行榜</div>"
