@@ -20,8 +20,8 @@ Public Class my_res_guan_aspx
         ' and every later request reuses them, so these reads happen once per application domain.
         If Not __initialized Then
             __stringResource = Me.ReadStringResource()
-            ' A VB array declared with (3) has four elements, indices 0 to 3. Editing this page,
-            ' its code file, or the toolbutton control or its code invalidates the built page.
+            ' A VB array declared with (3) has four elements, indices 0 to 3. These four files become
+            ' the response's file dependencies (for output caching).
             Dim dependencies(3) As String
             dependencies(0) = "~/my/res_guan.aspx"
             dependencies(1) = "~/my/res_guan.aspx.vb"
