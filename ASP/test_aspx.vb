@@ -165,7 +165,7 @@ Namespace ASP
             ' this resource.
             Me.SetStringResourcePointer(test_aspx.__stringResource, 0)
             Me.__BuildControlTree(Me)
-            ' A change to either listed file marks the page as out of date.
+            ' The two listed files become the response's file dependencies (for output caching).
             Me.AddWrappedFileDependencies(test_aspx.__fileDependencies)
             ' Request collections checked from here on throw HttpRequestValidationException on
             ' input that looks like markup or script.
