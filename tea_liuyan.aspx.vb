@@ -12,7 +12,7 @@ Public Class tea_liuyan
     Protected WithEvents form1 As Global.System.Web.UI.HtmlControls.HtmlForm
 
     Protected Sub btn_liu_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btn_liu.Click
-        Dim mylink As New MIRIRIA_FUNCTION
+        Dim fun As New MIRIRIA_FUNCTION
         Dim neirong As String
         Dim tea As String = Request.QueryString.Item("tea")
         Dim name As String = System.Web.HttpUtility.UrlDecode(Request.Cookies("mycount").Item("xingming"))
@@ -20,30 +20,30 @@ Public Class tea_liuyan
         If (neirong.Trim.Length < 5) Then
             message.Text = "<font color=red>请填写内容，或内容太短！</font>"
         Else
-            message.Text = mylink.LiuYan_add(tea, name, neirong)
+            message.Text = fun.LiuYan_add(tea, name, neirong)
         End If
         bind()
-        mylink = Nothing
+        fun = Nothing
     End Sub
     Sub bind()
-        Dim mylink As New MIRIRIA_FUNCTION
+        Dim fun As New MIRIRIA_FUNCTION
         Dim tea As String = Request.QueryString.Item("tea")
         Dim name As String = System.Web.HttpUtility.UrlDecode(Request.Cookies("mycount").Item("xingming"))
-        L_neirong.Text = mylink.LiuYan_bind(tea, name)
-        mylink = Nothing
+        L_neirong.Text = fun.LiuYan_bind(tea, name)
+        fun = Nothing
     End Sub
     Sub del()
         Dim ids As Integer
-        Dim mylink As New MIRIRIA_FUNCTION
+        Dim fun As New MIRIRIA_FUNCTION
         Dim tea As String = Request.QueryString.Item("tea")
         ids = Request.QueryString.Item("id")
         '只删本人的留言：留言板给本人列出删除链接的那一条
-        If InStr(mylink.LiuYan_bind(tea, System.Web.HttpUtility.UrlDecode(Request.Cookies("mycount").Item("xingming"))), "&id=" & ids.ToString & ">") = 0 Then
+        If InStr(fun.LiuYan_bind(tea, System.Web.HttpUtility.UrlDecode(Request.Cookies("mycount").Item("xingming"))), "&id=" & ids.ToString & ">") = 0 Then
             message.Text = "<font color=red>提示：影响数据行数0</font>"
         Else
-            message.Text = mylink.LiuYan_del(tea, ids)
+            message.Text = fun.LiuYan_del(tea, ids)
         End If
-        mylink = Nothing
+        fun = Nothing
     End Sub
 
     Sub ifdenglu()

@@ -30,8 +30,7 @@ Namespace ASP
         End Property
 
         Private Function __BuildControlTitle() As HtmlTitle
-            Dim title As New HtmlTitle()
-            Return title
+            Return New HtmlTitle()
         End Function
 
         Private Function __BuildControlStyleLink() As HtmlLink
