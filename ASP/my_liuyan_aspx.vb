@@ -36,8 +36,7 @@ Namespace ASP
 
         <System.Diagnostics.DebuggerNonUserCode()>
         Private Function __BuildControl__control3() As Global.System.Web.UI.HtmlControls.HtmlTitle
-            Dim title As Global.System.Web.UI.HtmlControls.HtmlTitle = New Global.System.Web.UI.HtmlControls.HtmlTitle()
-            Return title
+            Return New Global.System.Web.UI.HtmlControls.HtmlTitle()
         End Function
 
         <System.Diagnostics.DebuggerNonUserCode()>
