@@ -37,8 +37,7 @@ Namespace ASP
 
         <DebuggerNonUserCode()> _
         Private Function __BuildControl__control3() As HtmlTitle
-            Dim headTitle As New HtmlTitle()
-            Return headTitle
+            Return New HtmlTitle()
         End Function
 
         <DebuggerNonUserCode()> _
