@@ -43,8 +43,7 @@ Namespace ASP
 
         <System.Diagnostics.DebuggerNonUserCode()> _
         Private Function __BuildControlTitle() As System.Web.UI.HtmlControls.HtmlTitle
-            Dim title As New System.Web.UI.HtmlControls.HtmlTitle()
-            Return title
+            Return New System.Web.UI.HtmlControls.HtmlTitle()
         End Function
 
         <System.Diagnostics.DebuggerNonUserCode()> _
