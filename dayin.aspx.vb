@@ -9,8 +9,8 @@ Partial Class dayin
     ''' css/jq/start/custom.css, then css/my/1024_768.css, then css/muban/0/css.css.
     ''' </summary>
     Sub MyCss()
-        Dim my_id As String
-        my_id = "start"
+        Dim t_style_color As String
+        t_style_color = "start"
         '蓝色系列：ui-lightness 暗红色：redmond 白色系列：start 灰色系列：dot-luv
         Dim t_style_width As String
         t_style_width = "1024_768" '1024_768 960_24
@@ -19,7 +19,7 @@ Partial Class dayin
         Dim hLink_jq As New HtmlLink()
         hLink_jq.Attributes.Add("type", "text/css")
         hLink_jq.Attributes.Add("rel", "stylesheet")
-        hLink_jq.Attributes.Add("href", "css/jq/" & my_id & "/custom.css")
+        hLink_jq.Attributes.Add("href", "css/jq/" & t_style_color & "/custom.css")
         Header.Controls.Add(hLink_jq)
         Dim hLink_my As New HtmlLink()
         hLink_my.Attributes.Add("type", "text/css")
