@@ -52,7 +52,7 @@ Public Class admin_xueqi
         ' Implicit String-to-Integer conversion: the check above has sent back empty and
         ' non-numeric fields with its message.
         Dim xueqi_str As Integer = t_xueqi.Text.Trim
-        Dim key_str As String = t_mingcheng.Text.Trim
+        Dim shuoming_str As String = t_mingcheng.Text.Trim
         Dim zhoushu_str As Integer = t_zhoushu.Text.Trim
         Dim x As New MIRIRIA_FUNCTION()
         ' The result is checked only for term 2 or above. Term 1 can always be added, whatever
@@ -67,7 +67,7 @@ Public Class admin_xueqi
         x = Nothing
 
         Dim x2 As New MIRIRIA_FUNCTION_ADMIN
-        message.Text = x2.XueQi_add(xueqi_str, key_str, zhoushu_str)
+        message.Text = x2.XueQi_add(xueqi_str, shuoming_str, zhoushu_str)
         x2 = Nothing
         BindData()
     End Sub
@@ -99,13 +99,13 @@ Public Class admin_xueqi
         ' Cells(3) and Cells(4) have a TextBox as their first control only while the row is in
         ' edit mode. These indexes must match the description and week-count columns.
         Dim tb As TextBox = CType(e.Item.Cells(3).Controls(0), TextBox)
-        Dim key_str As String = tb.Text.Trim
+        Dim shuoming_str As String = tb.Text.Trim
         tb = CType(e.Item.Cells(4).Controls(0), TextBox)
         Dim zhoushu_str As String = tb.Text
         Dim x As New MIRIRIA_FUNCTION_ADMIN
         ' The new week count is appended to the returned message, so the admin sees the value that
         ' was saved.
-        message.Text = x.XueQi_update(CInt(pid), key_str, CInt(zhoushu_str)) & zhoushu_str
+        message.Text = x.XueQi_update(CInt(pid), shuoming_str, CInt(zhoushu_str)) & zhoushu_str
         x = Nothing
         ' Leave edit mode before rebinding. Otherwise the row reappears with edit boxes.
         grid.EditItemIndex = -1
