@@ -82,9 +82,9 @@ Public Class index
 
     Public Sub BindZhouCi()
         Dim fun1 As New MIRIRIA_FUNCTION
-        Dim xueqiId As Integer = drop_xueqi.SelectedValue()
+        Dim xueqi As Integer = drop_xueqi.SelectedValue()
         Dim zhoushu As Integer
-        zhoushu = fun1.Bind_zhoushu_drop(xueqiId)
+        zhoushu = fun1.Bind_zhoushu_drop(xueqi)
         drop_zhouci.Items.Clear()
         drop_zhouci.Items.Add(New System.Web.UI.WebControls.ListItem("周次", 0))
         For i As Int32 = 1 To zhoushu
