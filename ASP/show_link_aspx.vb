@@ -28,8 +28,7 @@ Namespace ASP
 
         <DebuggerNonUserCode()>
         Private Function __BuildControl__control3() As System.Web.UI.HtmlControls.HtmlTitle
-            Dim title As New System.Web.UI.HtmlControls.HtmlTitle()
-            Return title
+            Return New System.Web.UI.HtmlControls.HtmlTitle()
         End Function
 
         <DebuggerNonUserCode()>
