@@ -57,8 +57,8 @@ Public Class admin_xueke
     End Sub
 
     ''' <summary>
-    ''' Cell 1 stays plain text in edit mode, so it still holds the old number, while cells 2 and 3
-    ''' hold edit text boxes.
+    ''' Cell 1 is read-only, so in edit mode it still holds the record id as plain text, while cells
+    ''' 2 and 3 hold edit text boxes.
     ''' </summary>
     Private Sub grid_UpdateCommand(ByVal source As System.Object, ByVal e As System.Web.UI.WebControls.DataGridCommandEventArgs) Handles grid.UpdateCommand
         '取得专业的原编号
