@@ -41,8 +41,7 @@ Namespace ASP
 
         <System.Diagnostics.DebuggerNonUserCode()>
         Private Function __BuildControl__control3() As HtmlTitle
-            Dim __ctrl As New HtmlTitle()
-            Return __ctrl
+            Return New HtmlTitle()
         End Function
 
         <System.Diagnostics.DebuggerNonUserCode()>
