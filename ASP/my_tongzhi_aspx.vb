@@ -48,8 +48,7 @@ Public Class my_tongzhi_aspx
 
     <System.Diagnostics.DebuggerNonUserCode()> _
     Private Function __BuildControl__control3() As HtmlTitle
-        Dim ctrl As New HtmlTitle()
-        Return ctrl
+        Return New HtmlTitle()
     End Function
 
     <System.Diagnostics.DebuggerNonUserCode()> _
